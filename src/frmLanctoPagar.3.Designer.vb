@@ -1,0 +1,4 @@
+Partial Class frmLanctoPagar
+    Inherits System.Windows.Forms.Form
+
+End Class

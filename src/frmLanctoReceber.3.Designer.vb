@@ -1,0 +1,4 @@
+Partial Class frmLanctoReceber
+    Inherits System.Windows.Forms.Form
+
+End Class
