@@ -353,7 +353,7 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub TrocarEmpresaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TrocarEmpresaToolStripMenuItem.Click
-
+        frmSelecionarRegional.ShowDialog(Me)
     End Sub
 
     Private Sub frmPrincipal_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
@@ -366,7 +366,7 @@ Public Class frmPrincipal
         e.Graphics.DrawImage(logoEmpresa, 10, Me.ClientSize.Height - logoEmpresa.Height - 10 - Me.StatusStrip1.Height, logoEmpresa.Width, logoEmpresa.Height)
 
         ' Centred: half the client size minus half the image size on each axis.
-        e.Graphics.DrawImage(My.Resources.logo_financeiro_fw, Me.ClientSize.Width / 2 - My.Resources.logo_financeiro_fw.Width / 2, Me.ClientSize.Height / 2 - My.Resources.logo_financeiro_fw.Height / 2, My.Resources.logo_financeiro_fw.Width, My.Resources.logo_financeiro_fw.Height)
+        e.Graphics.DrawImage(My.Resources.logo_financeiro_fw, Me.ClientSize.Width \ 2 - My.Resources.logo_financeiro_fw.Width \ 2, Me.ClientSize.Height \ 2 - My.Resources.logo_financeiro_fw.Height \ 2, My.Resources.logo_financeiro_fw.Width, My.Resources.logo_financeiro_fw.Height)
     End Sub
 
     Private Sub frmPrincipal_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize

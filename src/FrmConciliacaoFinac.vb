@@ -1,0 +1,4 @@
+Public Class FrmConciliacaoFinac
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class FrmListRazaoBanco
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmCadastroContaCorrente
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmCadastroUsuarios
+    Inherits Form
+
+End Class

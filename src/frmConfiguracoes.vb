@@ -1,0 +1,4 @@
+Public Class frmConfiguracoes
+    Inherits Form
+
+End Class

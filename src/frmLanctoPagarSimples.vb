@@ -1,0 +1,4 @@
+Public Class frmLanctoPagarSimples
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmLanctoReceberSimples
+    Inherits Form
+
+End Class

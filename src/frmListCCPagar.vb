@@ -1,0 +1,4 @@
+Public Class frmListCCPagar
+    Inherits Form
+
+End Class

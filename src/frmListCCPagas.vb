@@ -1,0 +1,4 @@
+Public Class frmListCCPagas
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmListCCReceber
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmListCCRecebidas
+    Inherits Form
+
+End Class

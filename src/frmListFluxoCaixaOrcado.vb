@@ -1,0 +1,4 @@
+Public Class frmListFluxoCaixaOrcado
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmListFluxoCaixaRealizado
+    Inherits Form
+
+End Class

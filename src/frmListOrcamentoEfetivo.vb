@@ -1,0 +1,4 @@
+Public Class frmListOrcamentoEfetivo
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmListPrevisaoOrcamentoPagto
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmMySqlBackUp
+    Inherits Form
+
+End Class

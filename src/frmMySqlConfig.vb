@@ -1,0 +1,4 @@
+Public Class frmMySqlConfig
+    Inherits Form
+
+End Class

@@ -1,0 +1,4 @@
+Public Class frmMySqlRestore
+    Inherits Form
+
+End Class

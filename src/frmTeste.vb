@@ -1,0 +1,4 @@
+Public Class frmTeste
+    Inherits Form
+
+End Class
