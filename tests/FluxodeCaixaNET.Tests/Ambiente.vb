@@ -25,7 +25,7 @@ Public Module Ambiente
         If preparado Then Return
         File.WriteAllLines(Path.Combine(classMySQL.PastaPrograma, classMySQL.ArquivoConfiguracao),
             {"servidor=127.0.0.1", "porta=" & Porta, "usuario=root", "senha=" & Senha,
-             "banco=fin", "senha_admin=admin", "pasta_atualizacao=" & Path.Combine(Path.GetTempPath, "fluxo-atualizacao")})
+             "banco=fin", "senha_admin=admin", "pasta_atualizacao=" & Path.Combine(classMySQL.PastaPrograma, "atualizacao")})
         ' A child run (LoginTests) uses the databases its parent made.
         If Environment.GetEnvironmentVariable("FLUXO_FILHO") = "1" Then preparado = True : Return
         Using cn As New MySqlConnection("Server=127.0.0.1;Port=" & Porta & ";User ID=root;Password=" & Senha & ";SslMode=None")
@@ -63,6 +63,15 @@ Public Module Ambiente
     Public Function Aberto(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T).LastOrDefault
     End Function
+
+    ''' <summary>Lets the window messages (timers, background results) run until the condition holds (10 s at most).</summary>
+    Public Sub Esperar(condicao As Func(Of Boolean))
+        Dim limite = Now.AddSeconds(10)
+        Do Until condicao() OrElse Now > limite
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
 
     Public Sub FecharTudo()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList

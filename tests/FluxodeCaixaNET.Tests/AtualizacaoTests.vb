@@ -1,0 +1,56 @@
+Imports System.IO
+Imports FluxodeCaixa.NET
+
+Public Class AtualizacaoTests
+    Private ReadOnly pasta As String = Path.Combine(classMySQL.PastaPrograma, "atualizacao")
+
+    Public Sub New()
+        If Directory.Exists(pasta) Then Directory.Delete(pasta, True)
+    End Sub
+
+    Private Function Verificar(p As frmPrincipal, ParamArray respostas() As DialogResult) As String
+        Using d As New Dialogos(respostas)
+            Clicar(p.VerificarAtualizaçõesToolStripMenuItem)
+            Esperar(Function() d.Mensagens.Count > 0)
+            Return d.Ultima
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub Gerar_update_dat_e_verificar_sem_versao_nova()
+        Dim p = Entrar()
+        Directory.CreateDirectory(pasta)
+        File.WriteAllText(Path.Combine(pasta, "FluxodeCaixaNET.exe"), "x")
+        Using d As New Dialogos
+            Clicar(p.GerarUpdatedatToolStripMenuItem)
+        End Using
+        Assert.Equal({"FluxodeCaixaNET.exe;1"}, File.ReadAllLines(Path.Combine(pasta, "update.dat")))
+        Assert.Equal(Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString, File.ReadAllText(Path.Combine(pasta, "version.dat")))
+        Assert.Equal("O sistema já está atualizado!", Verificar(p))
+        FecharTudo()
+    End Sub
+
+    <Fact>
+    Public Sub Pasta_inacessivel_mostra_o_erro()
+        Dim p = Entrar()
+        Assert.Contains("Pasta de atualização não encontrada", Verificar(p))
+        FecharTudo()
+    End Sub
+
+    <Fact>
+    Public Sub Versao_nova_e_oferecida_e_aplicada()
+        Dim p = Entrar()
+        Directory.CreateDirectory(pasta)
+        File.WriteAllText(Path.Combine(pasta, "leiame-nova-versao.txt"), "nova")
+        File.WriteAllLines(Path.Combine(pasta, "update.dat"), {"leiame-nova-versao.txt;4"})
+        File.WriteAllText(Path.Combine(pasta, "version.dat"), "99.0.0.0")
+        Assert.StartsWith("Existem atualizações disponíveis!", Verificar(p, DialogResult.No))
+        Dim copia = Path.Combine(classMySQL.PastaPrograma, "leiame-nova-versao.txt")
+        If File.Exists(copia) Then File.Delete(copia)
+        Dim frm As New AutoUpdate.frmAtualizacaoAutomatica
+        frm.Show(p)
+        frm.ExecutarAtualizacao()
+        Assert.Equal("nova", File.ReadAllText(copia))
+        FecharTudo()
+    End Sub
+End Class
