@@ -42,11 +42,13 @@ Public Module Ambiente
     ''' <summary>One value of the program's database.</summary>
     Public Function Valor(sql As String, ParamArray valores() As Object) As Object
         Dim rs As New Recordset
+        Preparar()
         Assert.True(classMySQL.Consultar(sql, rs, False, valores), sql)
         Return If(rs.EOF, Nothing, rs.Fields(0).Value)
     End Function
 
     Public Sub Executar(sql As String, ParamArray valores() As Object)
+        Preparar()
         Assert.True(classMySQL.Executar(sql, False, False, 0, valores), sql)
     End Sub
 

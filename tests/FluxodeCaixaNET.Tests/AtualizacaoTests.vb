@@ -2,9 +2,11 @@ Imports System.IO
 Imports FluxodeCaixa.NET
 
 Public Class AtualizacaoTests
+    Implements IDisposable
     Private ReadOnly pasta As String = Path.Combine(classMySQL.PastaPrograma, "atualizacao")
 
-    Public Sub New()
+    ' No update folder outside these tests, so no other login is offered an update.
+    Public Sub Dispose() Implements IDisposable.Dispose
         If Directory.Exists(pasta) Then Directory.Delete(pasta, True)
     End Sub
 
@@ -19,6 +21,7 @@ Public Class AtualizacaoTests
     <Fact>
     Public Sub Gerar_update_dat_e_verificar_sem_versao_nova()
         Dim p = Entrar()
+        Dispose()
         Directory.CreateDirectory(pasta)
         File.WriteAllText(Path.Combine(pasta, "FluxodeCaixaNET.exe"), "x")
         Using d As New Dialogos
@@ -40,6 +43,7 @@ Public Class AtualizacaoTests
     <Fact>
     Public Sub Versao_nova_e_oferecida_e_aplicada()
         Dim p = Entrar()
+        Dispose()
         Directory.CreateDirectory(pasta)
         File.WriteAllText(Path.Combine(pasta, "leiame-nova-versao.txt"), "nova")
         File.WriteAllLines(Path.Combine(pasta, "update.dat"), {"leiame-nova-versao.txt;4"})
