@@ -106,19 +106,19 @@ Public Class SimplesTests
 
     Private Function Pesquisa(abrir As Action) As String()
         abrir()
-        Return Listados(Aberto(Of Apoio.UI.frmPesquisaSimples)()).Where(Function(doc) doc.StartsWith("PESQ-")).ToArray
+        Return Listados(Aberto(Of Apoio.UI.frmPesquisaSimples)()).Where(Function(doc) doc.StartsWith("SIMPL-")).ToArray
     End Function
 
     <Fact>
     Public Sub Simplificados_so_nas_pesquisas_simplificadas()
         Dim f = Abrir(Entrar().menuMovimentacaoContasPagarLancamentoSimplificado)
         For Each tabela In {"pagar", "receber"}
-            Executar("insert into " & tabela & " (NumeroDocumento, Simples) values ('PESQ-S', 'S'), ('PESQ-N', 'N')")
+            Executar("insert into " & tabela & " (NumeroDocumento, Simples) values ('SIMPL-S', 'S'), ('SIMPL-N', 'N')")
         Next
-        Assert.Equal({"PESQ-S"}, Pesquisa(Sub() modPesquisa.PesquisarLanctoPagarSimples(f, "x")))
-        Assert.Equal({"PESQ-N"}, Pesquisa(Sub() modPesquisa.PesquisarLanctoPagar(f, "x")))
-        Assert.Equal({"PESQ-S"}, Pesquisa(Sub() modPesquisa.PesquisarLanctoReceberSimples(f, "x")))
-        Assert.Equal({"PESQ-N"}, Pesquisa(Sub() modPesquisa.PesquisarLanctoReceber(f, "x")))
+        Assert.Equal({"SIMPL-S"}, Pesquisa(Sub() modPesquisa.PesquisarLanctoPagarSimples(f, "x")))
+        Assert.Equal({"SIMPL-N"}, Pesquisa(Sub() modPesquisa.PesquisarLanctoPagar(f, "x")))
+        Assert.Equal({"SIMPL-S"}, Pesquisa(Sub() modPesquisa.PesquisarLanctoReceberSimples(f, "x")))
+        Assert.Equal({"SIMPL-N"}, Pesquisa(Sub() modPesquisa.PesquisarLanctoReceber(f, "x")))
         FecharTudo()
     End Sub
 
