@@ -1,4 +1,3 @@
 Public Class frmTeste
-    Inherits Form
 
 End Class
