@@ -1,0 +1,20 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmListPrevisaoOrcamentoPagto
+    Inherits frmListCCPagar
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.SuspendLayout()
+        '
+        'frmListPrevisaoOrcamentoPagto
+        '
+        Me.Name = "frmListPrevisaoOrcamentoPagto"
+        Me.Text = "Listagem de Previsão"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class
