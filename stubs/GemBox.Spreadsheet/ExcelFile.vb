@@ -209,8 +209,17 @@ Public Class CellStyle
         End Set
     End Property
 
-    Public ReadOnly Property Font As New ExcelFont(estilo.Font)
-    Public ReadOnly Property FillPattern As New FillPattern(estilo.Fill)
+    Public ReadOnly Property Font As ExcelFont
+        Get
+            Return New ExcelFont(estilo.Font)
+        End Get
+    End Property
+
+    Public ReadOnly Property FillPattern As FillPattern
+        Get
+            Return New FillPattern(estilo.Fill)
+        End Get
+    End Property
 End Class
 
 Public Class FillPattern

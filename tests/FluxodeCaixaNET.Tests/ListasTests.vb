@@ -17,12 +17,6 @@ Public Class ListasTests
     Private Shared Sub Dados()
         If pronto Then Return
         Preparar()
-        ' The program looks for its report layouts beside the running exe, here the test runner.
-        Dim rel = Path.Combine(Path.GetDirectoryName(Assembly.GetEntryAssembly.Location), "Rel")
-        Directory.CreateDirectory(rel)
-        For Each arq In Directory.GetFiles(Path.Combine(classMySQL.PastaPrograma, "Rel"))
-            File.Copy(arq, Path.Combine(rel, Path.GetFileName(arq)), True)
-        Next
         Executar("insert into Banco (numero, descricao) values ('995', 'BANCO LISTA')")
         banco = Valor("select max(id) from Banco")
         Executar("insert into Agencia (id_banco, numero_banco, agencia) values (@p0, '995', '0001')", banco)
