@@ -9,15 +9,11 @@ Public NotInheritable Class SpreadsheetInfo
 End Class
 
 Public Enum HorizontalAlignmentStyle
-    General
-    Left
     Center
-    Right
 End Enum
 
 <Flags>
 Public Enum MultipleBorders
-    None = 0
     Top = 1
     Bottom = 2
     Left = 4
@@ -25,10 +21,7 @@ Public Enum MultipleBorders
 End Enum
 
 Public Enum LineStyle
-    None
     Thin
-    Medium
-    Thick
 End Enum
 
 Public Class ExcelFile
@@ -141,7 +134,7 @@ Public Class CellRange
 
     Public WriteOnly Property Merged As Boolean
         Set(value As Boolean)
-            If value Then faixa.Merge() Else faixa.Unmerge()
+            If value Then faixa.Merge()
         End Set
     End Property
 
@@ -153,9 +146,7 @@ Public Class CellRange
 
     ''' <summary>Draws the chosen outside edges of the range.</summary>
     Public Sub SetBorders(multipleBorders As MultipleBorders, lineColor As Color, lineStyle As LineStyle)
-        Dim estilo As XLBorderStyleValues = If(lineStyle = LineStyle.Thick, XLBorderStyleValues.Thick,
-                                              If(lineStyle = LineStyle.Medium, XLBorderStyleValues.Medium,
-                                              If(lineStyle = LineStyle.Thin, XLBorderStyleValues.Thin, XLBorderStyleValues.None)))
+        Dim estilo As XLBorderStyleValues = XLBorderStyleValues.Thin
         Dim cor As XLColor = XLColor.FromColor(lineColor)
         If multipleBorders.HasFlag(MultipleBorders.Top) Then faixa.FirstRow.Style.Border.SetTopBorder(estilo).Border.SetTopBorderColor(cor)
         If multipleBorders.HasFlag(MultipleBorders.Bottom) Then faixa.LastRow.Style.Border.SetBottomBorder(estilo).Border.SetBottomBorderColor(cor)
@@ -205,12 +196,21 @@ Public Class CellStyle
 
     Public WriteOnly Property HorizontalAlignment As HorizontalAlignmentStyle
         Set(value As HorizontalAlignmentStyle)
-            estilo.Alignment.Horizontal = CType([Enum].Parse(GetType(XLAlignmentHorizontalValues), value.ToString), XLAlignmentHorizontalValues)
+            estilo.Alignment.Horizontal = XLAlignmentHorizontalValues.Center
         End Set
     End Property
 
-    Public ReadOnly Property Font As New ExcelFont(estilo.Font)
-    Public ReadOnly Property FillPattern As New FillPattern(estilo.Fill)
+    Public ReadOnly Property Font As ExcelFont
+        Get
+            Return New ExcelFont(estilo.Font)
+        End Get
+    End Property
+
+    Public ReadOnly Property FillPattern As FillPattern
+        Get
+            Return New FillPattern(estilo.Fill)
+        End Get
+    End Property
 End Class
 
 Public Class FillPattern
