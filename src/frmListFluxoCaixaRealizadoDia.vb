@@ -113,7 +113,7 @@ Public Class frmListFluxoCaixaRealizadoDia
 
         ' This query only finds the latest day with movement in the month. It counts reconciled
         ' entries (CBConcilia = 'S') on accounts that are not fixed-fund accounts (FundoFixo =
-        ' 'N'). It groups by cost centre code and description only. UNION, unlike UNION ALL, drops
+        ' 'N'). It groups by cost centre code, description and day. UNION, unlike UNION ALL, drops
         ' any receipt and payment rows that are identical in all five columns.
         strCmd = " Select IFNULL(Sum(recebercentrocusto.ValorCentroCusto), 0) As ValorCentroCusto, Outras.CBData, " &
         "centro_custo.id_string As CodCentroCusto, " &
@@ -133,7 +133,7 @@ Public Class frmListFluxoCaixaRealizadoDia
         " INNER JOIN receber ON recebimentosbaixa.IdLancamentos = receber.IdLancamento"
         strCmd &= " WHERE Outras.CBData BetWeen '" & strCBDataInicial & "' And '" & strCBDataFinal & "'"
         strCmd &= " And Outras.CBConcilia = 'S' AND conta_corrente.FundoFixo = 'N' " &
-        " GROUP BY centro_custo.id_string, centro_custo.descricao"
+        " GROUP BY centro_custo.id_string, centro_custo.descricao, Outras.CBData"
         strCmd &= " UNION"
         strCmd &= " Select IFNULL(Sum(pagarcentrocusto.ValorCentroCusto), 0) As ValorCentroCusto, Outros.CBData, " &
         "centro_custo.id_string As CodCentroCusto, " &
@@ -153,7 +153,7 @@ Public Class frmListFluxoCaixaRealizadoDia
          " INNER JOIN pagar ON vencimentosbaixa.IdLancamentos = pagar.IdLancamento"
         strCmd &= " WHERE Outros.CBData BetWeen '" & strCBDataInicial & "' And '" & strCBDataFinal & "'"
         strCmd &= " And Outros.CBConcilia = 'S' AND conta_corrente.FundoFixo = 'N' " &
-        " GROUP BY centro_custo.id_string, centro_custo.descricao"
+        " GROUP BY centro_custo.id_string, centro_custo.descricao, Outros.CBData"
         ' Descending order puts the latest date in the first row, which is the only row read.
         strCmd &= " ORDER BY CBData Desc"
 
@@ -213,7 +213,7 @@ Public Class frmListFluxoCaixaRealizadoDia
         " INNER JOIN receber ON recebimentosbaixa.IdLancamentos = receber.IdLancamento"
         strCmd &= " WHERE Outras.CBData BetWeen '" & strCBDataInicial & "' And '" & strCBDataFinal & "'"
         strCmd &= " And Outras.CBConcilia = 'S' AND conta_corrente.FundoFixo = 'N' " &
-        " GROUP BY centro_custo.id_string, centro_custo.descricao"
+        " GROUP BY centro_custo.id_string, centro_custo.descricao, Outras.CBData"
         strCmd &= " UNION"
         strCmd &= " Select IFNULL(Sum(pagarcentrocusto.ValorCentroCusto), 0) As ValorCentroCusto, Outros.CBData, " &
         "centro_custo.id_string As CodCentroCusto, " &
@@ -233,7 +233,7 @@ Public Class frmListFluxoCaixaRealizadoDia
          " INNER JOIN pagar ON vencimentosbaixa.IdLancamentos = pagar.IdLancamento"
         strCmd &= " WHERE Outros.CBData BetWeen '" & strCBDataInicial & "' And '" & strCBDataFinal & "'"
         strCmd &= " And Outros.CBConcilia = 'S' AND conta_corrente.FundoFixo = 'N' " &
-        " GROUP BY centro_custo.id_string, centro_custo.descricao"
+        " GROUP BY centro_custo.id_string, centro_custo.descricao, Outros.CBData"
         strCmd &= " ORDER BY CBData"
 
         If Consultar(strCmd, rst) Then
@@ -247,7 +247,6 @@ Public Class frmListFluxoCaixaRealizadoDia
 
 
                     If iDiaAtual <> CDbl(Mid(rst.Fields("CBData").Value, 1, 2)) And iDiaAtual <> 0 Then
-                        If iMesAtual <> CDbl(Mid(rst.Fields("CBData").Value, 1, 2)) Then
                             ' This loop can only end because the rows arrive in ascending day
                             ' order, which the ORDER BY CBData above provides; iMesAtual only
                             ' counts upward until it meets the row's day.
@@ -267,7 +266,6 @@ Public Class frmListFluxoCaixaRealizadoDia
                             "s" & Mid(rst.Fields("CBData").Value, 1, 2) & " = '" & SetDoubleMySql(dblSaldo) & "' " &
                             "where descricao = 'Saldo Inicial'"
                             Executar(strCmd)
-                        End If
                     End If
 
                     ' Only TipoLacto "rc" increases the balance. Every other value, whatever it

@@ -183,9 +183,6 @@ Public Class frmListFluxoOrcadoDia
                 While rs.EOF = False
                     ' Quebra por dia
                     If diaA <> Mid(rs.Fields("Data").Value, 1, 2) And diaA <> 0 Then
-                        ' diaR is diaA + 1, so this block runs only when the new day is not the
-                        ' day right after diaA.
-                        If diaR <> Mid(rs.Fields("Data").Value, 1, 2) Then
                             While diaR <> Mid(rs.Fields("Data").Value, 1, 2)
                                 sql = "UPDATE rel_fluxo_caixa_periodo_dia set s" & Format(diaR, "00") & " = '" & SetDoubleMySql(saldoAnterior) & "' where descricao = 'Saldo Inicial'"
 
@@ -198,7 +195,6 @@ Public Class frmListFluxoOrcadoDia
                             ' must be the two-digit day that matches columns s01 to s31.
                             sql = "UPDATE rel_fluxo_caixa_periodo_dia set s" & Mid(rs.Fields("Data").Value, 1, 2) & " = '" & SetDoubleMySql(saldoAnterior) & "' where descricao = 'Saldo Inicial'"
                             classMySQL.Executar(sql, True, True, 0)
-                        End If
                     End If
 
                     ' Calculo do saldo diário

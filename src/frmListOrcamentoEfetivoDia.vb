@@ -222,10 +222,6 @@ Public Class frmListOrcamentoEfetivoDia
             ' Runs only when the day changes and this is not the first entry. Days before the
             ' first entry day keep the opening balance written by the seeding loop.
             If (numDia <> Mid(rs.Fields("Data").Value, 1, 2)) And (numDia <> 0) Then
-              ' Consecutive days fail this test: if the previous entry was on day 03 and this one
-              ' is on day 04, numDiaAux is already 4. In that case nothing is written here, and
-              ' day 04's Saldo Inicial column keeps the value from the seeding loop.
-              If (numDiaAux <> Mid(rs.Fields("Data").Value, 1, 2)) Then
                 ' Fills every skipped day with the balance reached so far. After an entry on day
                 ' 03 and a next entry on day 07, it writes s04_P, s05_P and s06_P, then stops when
                 ' numDiaAux reaches 7. If a later row had a smaller day than an earlier one,
@@ -240,7 +236,6 @@ Public Class frmListOrcamentoEfetivoDia
                 ' of that day's entries are applied. In the example above this is s07_P.
                 sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Mid(rs.Fields("Data").Value, 1, 2) & "_P = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial'"
                 classMySQL.Executar(sAux, True, True, 0)
-              End If
             End If
 
             ' Tipo "E" raises the planned balance. Every other Tipo value lowers it, including an
@@ -315,8 +310,8 @@ Public Class frmListOrcamentoEfetivoDia
 
       ' Realized movements: received (recebercentrocusto) and paid (pagarcentrocusto) amounts per
       ' cost centre. Only conciliated entries (CBConcilia = 'S') on accounts with FundoFixo = 'N'
-      ' inside the month bounds are counted. Grouping is by centre code and description only, so
-      ' each centre gives at most one row from each half.
+      ' inside the month bounds are counted. Grouping is by centre code, description and day, so
+      ' each centre gives at most one row per day from each half.
       sAux = " Select IFNULL(Sum(recebercentrocusto.ValorCentroCusto), 0) As ValorCentroCusto, Outras.CBData, centro_custo.id_string As CodCentroCusto, centro_custo.descricao As dsCentroCusto, receber.TipoLacto"
       sAux = sAux & " From centro_custo"
       sAux = sAux & " INNER Join recebercentrocusto ON Centro_Custo.Id = recebercentrocusto.IdCentroCusto"
@@ -328,7 +323,7 @@ Public Class frmListOrcamentoEfetivoDia
       sAux = sAux & " INNER JOIN receber ON recebimentosbaixa.IdLancamentos = receber.IdLancamento"
       sAux = sAux & " WHERE Outras.CBData BetWeen '" & dataInicial & "' And '" & dataFinal & "'"
       sAux = sAux & " And Outras.CBConcilia = 'S' AND conta_corrente.FundoFixo = 'N' "
-      sAux = sAux & " GROUP BY centro_custo.id_string, centro_custo.descricao"
+      sAux = sAux & " GROUP BY centro_custo.id_string, centro_custo.descricao, Outras.CBData"
 
       ' UNION drops rows that are identical in every selected column across the two halves.
       sAux = sAux & " UNION"
@@ -344,7 +339,7 @@ Public Class frmListOrcamentoEfetivoDia
       sAux = sAux & " INNER JOIN pagar ON vencimentosbaixa.IdLancamentos = pagar.IdLancamento"
       sAux = sAux & " WHERE Outros.CBData BetWeen '" & dataInicial & "' And '" & dataFinal & "'"
       sAux = sAux & " And Outros.CBConcilia = 'S' AND conta_corrente.FundoFixo = 'N' "
-      sAux = sAux & " GROUP BY centro_custo.id_string, centro_custo.descricao"
+      sAux = sAux & " GROUP BY centro_custo.id_string, centro_custo.descricao, Outros.CBData"
       ' In MySQL this ORDER BY applies to the whole UNION result. The first row's CBData therefore
       ' sets numDiaFinal for the realized side.
       sAux = sAux & " ORDER BY CBData Desc"
@@ -376,7 +371,7 @@ Public Class frmListOrcamentoEfetivoDia
       sAux = sAux & " INNER JOIN receber ON recebimentosbaixa.IdLancamentos = receber.IdLancamento"
       sAux = sAux & " WHERE Outras.CBData BetWeen '" & dataInicial & "' And '" & dataFinal & "'"
       sAux = sAux & " And Outras.CBConcilia = 'S' AND conta_corrente.FundoFixo = 'N' "
-      sAux = sAux & " GROUP BY centro_custo.id_string, centro_custo.descricao"
+      sAux = sAux & " GROUP BY centro_custo.id_string, centro_custo.descricao, Outras.CBData"
 
       sAux = sAux & " UNION"
 
@@ -391,7 +386,7 @@ Public Class frmListOrcamentoEfetivoDia
       sAux = sAux & " INNER JOIN pagar ON vencimentosbaixa.IdLancamentos = pagar.IdLancamento"
       sAux = sAux & " WHERE Outros.CBData BetWeen '" & dataInicial & "' And '" & dataFinal & "'"
       sAux = sAux & " And Outros.CBConcilia = 'S' AND conta_corrente.FundoFixo = 'N' "
-      sAux = sAux & " GROUP BY centro_custo.id_string, centro_custo.descricao"
+      sAux = sAux & " GROUP BY centro_custo.id_string, centro_custo.descricao, Outros.CBData"
       sAux = sAux & " ORDER BY CBData"
 
       If (classMySQL.Consultar(sAux, rs, True) = True) Then
@@ -400,7 +395,6 @@ Public Class frmListOrcamentoEfetivoDia
             ' Same day-change and gap-filling rules as the planned pass, applied to the "_E"
             ' columns. Days before the first realized entry keep the seeded value.
             If (numDia <> Mid(rs.Fields("CBData").Value, 1, 2)) And (numDia <> 0) Then
-              If (numDiaAux <> Mid(rs.Fields("CBData").Value, 1, 2)) Then
                 ' Fills skipped days with the realized balance reached so far. This stops only
                 ' when numDiaAux climbs to the new day, so rows must arrive in ascending CBData
                 ' order.
@@ -413,7 +407,6 @@ Public Class frmListOrcamentoEfetivoDia
                 ' day's movements.
                 sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Mid(rs.Fields("CBData").Value, 1, 2) & "_E = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial'"
                 classMySQL.Executar(sAux, True, True, 0)
-              End If
             End If
 
             ' TipoLacto "rc" raises the realized balance. Any other value lowers it.

@@ -171,7 +171,7 @@ Public Class frmListOrcamentosSintetico
                     rs.MoveNext()
                 End While
             Else
-                MsgBox("Sem registros para imprimir.", MsgBoxStyle.Information, "Atenção")
+                MsgBox("Sem registros para exportar.", MsgBoxStyle.Information, "Atenção")
                 f1.Close()
                 Exit Sub
             End If
