@@ -176,10 +176,6 @@ Public Class RelatoriosTests
 
     <Fact>
     Public Sub Sintetico_imprime_entradas_e_saidas_de_um_centro()
-        ' Under the test runner the program's folder (My.Application.Info) is the runner's: the layout goes there.
-        Dim rel = Path.Combine(Path.GetDirectoryName(Assembly.GetEntryAssembly.Location), "Rel")
-        Directory.CreateDirectory(rel)
-        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(RelatoriosTests).Assembly.Location), "Rel", "relOrcamentoSintetico.rpt"), Path.Combine(rel, "relOrcamentoSintetico.rpt"), True)
         Dim f = Abrir(Of frmListOrcamentosSintetico)(Function(p) p.ListagemDeOrçamentoCentroDeCustoToolStripMenuItem)
         f.dtpInicial.Value = #3/1/2003#
         f.dtpFinal.Value = #3/31/2003#

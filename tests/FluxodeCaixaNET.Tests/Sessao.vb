@@ -7,6 +7,8 @@ Public Module Sessao
         FecharTudo()
         Dim proprio As Boolean = d Is Nothing
         If proprio Then d = New Dialogos()
+        ' Every login starts from the first company, whatever an earlier test chose.
+        FluxodeCaixa.NET.modLocal.intIdEmpresa = 0
         d.Ao(Of frmSelecionarRegional)(Sub(f) f.btSelecionar.PerformClick())
         Dim lg As frmLogin = FluxodeCaixa.NET.My.MyProject.Forms.frmLogin
         lg.Show()
