@@ -1380,7 +1380,6 @@ Partial Class frmLanctoPagar
         '
         'BttNovo
         '
-        Me.BttNovo.Enabled = False
         Me.BttNovo.Image = CType(resources.GetObject("BttNovo.Image"), System.Drawing.Image)
         Me.BttNovo.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.BttNovo.Name = "BttNovo"
@@ -1390,7 +1389,6 @@ Partial Class frmLanctoPagar
         '
         'BttSalvar
         '
-        Me.BttSalvar.Enabled = False
         Me.BttSalvar.Image = CType(resources.GetObject("BttSalvar.Image"), System.Drawing.Image)
         Me.BttSalvar.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.BttSalvar.Name = "BttSalvar"
@@ -1400,7 +1398,6 @@ Partial Class frmLanctoPagar
         '
         'BttExcluir
         '
-        Me.BttExcluir.Enabled = False
         Me.BttExcluir.Image = CType(resources.GetObject("BttExcluir.Image"), System.Drawing.Image)
         Me.BttExcluir.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.BttExcluir.Name = "BttExcluir"

@@ -10,11 +10,11 @@ Partial Public Class frmLanctoPagar
 
 #Region "Formulario"
 
-    Private Sub frmLanctoPagar_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub frmLanctoPagar_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Dispose()
     End Sub
 
-    Private Sub frmLanctoPagar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmLanctoPagar_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Call modLocal.CarregarTipoDocto(cbTipoDocumento)
 
         ' A query-only profile can view entries but cannot save or delete them.
@@ -30,8 +30,9 @@ Partial Public Class frmLanctoPagar
 
         Call classPrincipal.LimparForm(Me)
 
-        btExcluir.Enabled = True
-        btSalvar.Enabled = True
+        ' Save and delete stay off for the query-only profile, as Load left them.
+        BttExcluir.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
+        BttSalvar.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
 
         Me.txtcfop.Text = ""
         cbTipoDocumento.Focus()

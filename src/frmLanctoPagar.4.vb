@@ -44,7 +44,7 @@ Partial Public Class frmLanctoPagar
 
     Private Sub txtValorCentroCusto_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) _
         Handles txtValorCentroCusto.KeyPress
-        classPrincipal.SomenteDouble(e.KeyChar, txtValorVenc, False)
+        classPrincipal.SomenteDouble(e.KeyChar, txtValorCentroCusto, False)
     End Sub
 
     Private Sub txtValorCentroCusto_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtValorCentroCusto.LostFocus
@@ -117,6 +117,7 @@ Partial Public Class frmLanctoPagar
             openFile.ShowReadOnly = True
 
             Dim openOK = openFile.ShowDialog
+            If openOK <> DialogResult.OK Then Exit Sub
             'Trate para caso o arquivo já exista; delete antes da cópia
             If System.IO.File.Exists(strCaminho & "\" & openFile.SafeFileName) Then
                 If MsgBox("Já existe um arquivo (" & openFile.SafeFileName & ") na pasta! Deseja exclui-lo?", 36, "Confirmação de exclusão") = 6 Then
@@ -246,7 +247,7 @@ Partial Public Class frmLanctoPagar
         End If
     End Sub
 
-    Private Sub frmLanctoPagar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmLanctoPagar_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 ' Turns Enter into Tab so the keyboard moves to the next field.
