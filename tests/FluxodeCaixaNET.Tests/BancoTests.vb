@@ -57,11 +57,7 @@ Public Class BancoTests
                                    Next
                                End Sub
             t.Start()
-            Try
-                Clicar(f.btExportar)
-            Catch ex As NullReferenceException
-                ' The GemBox stand-in's CellStyle fault (mended under issue 10) stops the sheet after the rows below are built.
-            End Try
+            Clicar(f.btExportar)
         End Using
         Dim dias = String.Join(",", Enumerable.Range(1, 31).Select(Function(i) "Dia" & i.ToString("00")))
         Return CStr(Valor("select group_concat(concat(Descricao, ';', coalesce(" & dias & ")) separator '|') from rel_fluxo_caixa_periodo_dia where IdUsuario=@p0 and Descricao<>'Saldo Inicial'",
@@ -189,10 +185,6 @@ Public Class BancoTests
         f.LocalizarConta(conta)
         f.dtpInicial.Value = #6/1/2098#
         f.dtpFinal.Value = #6/30/2098#
-        ' The program looks for Rel\ beside the entry assembly, which here is the test runner.
-        Dim rpt = Path.Combine(Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly.Location), "Rel", "relRazaoBanco.rpt")
-        Directory.CreateDirectory(Path.GetDirectoryName(rpt))
-        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(BancoTests).Assembly.Location), "Rel", "relRazaoBanco.rpt"), rpt, True)
         Using d As New Dialogos
             Clicar(f.btImprimir)
             Assert.Empty(d.Mensagens)
