@@ -11,8 +11,8 @@ Public Class frmCadastroCentroCusto
     Private Sub BtNovo_Click(sender As Object, e As EventArgs) Handles btNovo.Click
         Call classPrincipal.LimparForm(Me)
         Me.grpDados.Enabled = True
-        Me.btSalvar.Enabled = True
-        Me.btExcluir.Enabled = True
+        Me.btSalvar.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
+        Me.btExcluir.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
         Me.chkAtivo.Checked = True
         Me.txtCodigoString.Focus()
     End Sub
@@ -27,8 +27,8 @@ Public Class frmCadastroCentroCusto
 
         Call classPrincipal.LimparForm(Me)
         Me.grpDados.Enabled = True
-        Me.btSalvar.Enabled = True
-        Me.btExcluir.Enabled = True
+        Me.btSalvar.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
+        Me.btExcluir.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
 
         If classMySQL.Consultar(strSQL, rs, True) Then
             If rs.RecordCount > 0 Then
@@ -108,7 +108,7 @@ Public Class frmCadastroCentroCusto
             Me.Close()
         ElseIf e.KeyCode = Keys.L And e.Control Then
             Call modPesquisa.PesquisarLote(Me, "LocalizarLote", "")
-        ElseIf e.KeyCode = Keys.S And e.Control Then
+        ElseIf e.KeyCode = Keys.S And e.Control And Me.btSalvar.Enabled Then
             Call Salvar()
         End If
     End Sub

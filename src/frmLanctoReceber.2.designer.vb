@@ -1005,7 +1005,6 @@ Partial Class frmLanctoReceber
         'BttNovo
         '
         Me.BttNovo.AccessibleDescription = "Novo"
-        Me.BttNovo.Enabled = False
         Me.BttNovo.Image = CType(resources.GetObject("BttNovo.Image"), System.Drawing.Image)
         Me.BttNovo.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.BttNovo.Name = "BttNovo"
@@ -1016,7 +1015,6 @@ Partial Class frmLanctoReceber
         'BttSalvar
         '
         Me.BttSalvar.AccessibleDescription = "Salvar"
-        Me.BttSalvar.Enabled = False
         Me.BttSalvar.Image = CType(resources.GetObject("BttSalvar.Image"), System.Drawing.Image)
         Me.BttSalvar.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.BttSalvar.Name = "BttSalvar"
@@ -1027,7 +1025,6 @@ Partial Class frmLanctoReceber
         'BttExcluir
         '
         Me.BttExcluir.AccessibleDescription = "Excluir"
-        Me.BttExcluir.Enabled = False
         Me.BttExcluir.Image = CType(resources.GetObject("BttExcluir.Image"), System.Drawing.Image)
         Me.BttExcluir.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.BttExcluir.Name = "BttExcluir"

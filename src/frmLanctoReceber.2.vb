@@ -317,7 +317,7 @@ Partial Public Class frmLanctoReceber
         ElseIf e.KeyCode = Keys.F3 Then
             ' The callback is named in a string, so a rename of LocalizarLanctoReceber is not
             ' caught by the compiler.
-            modPesquisa.PesquisarLanctoPagar(Me, "LocalizarLanctoReceber", "")
+            modPesquisa.PesquisarLanctoReceber(Me, "LocalizarLanctoReceber", "")
         ElseIf e.KeyCode = Keys.Enter Then
             ' Enter on an empty code only moves focus, with no lookup.
             SelectNextControl(ActiveControl, True, True, True, True)

@@ -464,7 +464,7 @@ Partial Public Class frmLanctoReceber
         txtCodigoStringCentroCusto.Focus()
     End Sub
     Private Sub txtValorCentroCusto_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles txtValorCentroCusto.KeyPress
-        Call SomenteDouble(e.KeyChar, Me.txtValorVenc)
+        Call SomenteDouble(e.KeyChar, Me.txtValorCentroCusto)
     End Sub
 
 End Class

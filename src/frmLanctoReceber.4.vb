@@ -45,7 +45,7 @@ Partial Public Class frmLanctoReceber
 
             ' Each entry keeps its attachments in its own folder named after the trimmed entry
             ' code, created here on first use so the dialog can open in it.
-            local = "C:\NF\IdLanc" & Trim(Me.txtCodigo.Text)
+            local = "C:/NF/IdLanc" & Trim(Me.txtCodigo.Text)
             If Not IO.Directory.Exists(local) Then
                 IO.Directory.CreateDirectory(local)
             End If
@@ -99,7 +99,7 @@ Partial Public Class frmLanctoReceber
 
             ' Unlike attaching, searching never creates the folder; an entry with no folder only
             ' gets a warning.
-            local = "C:\NF\IdLanc" & Trim(Me.txtCodigo.Text)
+            local = "C:/NF/IdLanc" & Trim(Me.txtCodigo.Text)
             If Not IO.Directory.Exists(local) Then
                 MsgBox("Não existe pasta\arquivo para esse Lançamento.", vbExclamation, "Atenção")
                 Exit Sub
@@ -190,7 +190,7 @@ Partial Public Class frmLanctoReceber
         End If
     End Sub
 
-    Private Sub frmLanctoReceber_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmLanctoReceber_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 System.Windows.Forms.SendKeys.Send("{Tab}")

@@ -5,11 +5,11 @@ Imports Modulos
 Partial Public Class frmLanctoReceber
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmLanctoReceber_FormClosed(sender As Object, e As FormClosedEventArgs)
+    Private Sub frmLanctoReceber_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         Dispose()
     End Sub
 
-    Private Sub frmLanctoReceber_Load(sender As Object, e As EventArgs)
+    Private Sub frmLanctoReceber_Load(sender As Object, e As EventArgs) Handles Me.Load
         CarregarTipoDocto(cbTipoDocumento)
         ' Read-only users can view entries but cannot save or delete them.
         If classPrincipal.usuario.perfil_menus = IdConsulta Then
@@ -19,9 +19,8 @@ Partial Public Class frmLanctoReceber
     End Sub
     Private Sub LimparCampos()
         classPrincipal.LimparForm(Me)
-        ' This re-enables saving and deleting even for the read-only profile that Load restricted.
-        BttExcluir.Enabled = True
-        BttSalvar.Enabled = True
+        BttExcluir.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
+        BttSalvar.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
         cbTipoDocumento.Focus()
     End Sub
 
@@ -130,10 +129,11 @@ Partial Public Class frmLanctoReceber
 
         SalvarLancamento()
 
-        MsgBox("Dados salvos com sucesso.", MsgBoxStyle.Information, "Salvo.")
         If Err.Number <> 0 Then
             MsgBox("Não foi possível completar: Mensagem N°: " & Err.Number & " (" & Err.Description & ")", _
                    MsgBoxStyle.Critical, "Erro")
+        Else
+            MsgBox("Dados salvos com sucesso.", MsgBoxStyle.Information, "Salvo.")
         End If
     End Sub
     Public Sub LocalizarFavorecido(id As Double)
