@@ -48,6 +48,7 @@ Public Class frmRelatorio
             grade.Rows.Add(valores)
             rs.MoveNext()
         Loop
+        rs.MoveFirst()
         Return pagina
     End Function
 End Class

@@ -79,10 +79,6 @@ Public Class CentroCustoTests
     <Fact>
     Public Sub Imprimir_mostra_todos_por_descricao_com_cabecalho_e_parametros()
         Dim f = Abrir()
-        ' The program looks for Rel\ beside the entry assembly, which here is the test runner.
-        Dim rel = IO.Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetEntryAssembly.Location), "Rel")
-        IO.Directory.CreateDirectory(rel)
-        If Not IO.File.Exists(IO.Path.Combine(rel, "relCadastroCentroCusto.rpt")) Then IO.File.Copy(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(CentroCustoTests).Assembly.Location), "Rel", "relCadastroCentroCusto.rpt"), IO.Path.Combine(rel, "relCadastroCentroCusto.rpt"))
         Using d As New Dialogos
             Novo(f, "8.64.001", "ZZ ULTIMO")
             Novo(f, "8.64.002", "AA PRIMEIRO")

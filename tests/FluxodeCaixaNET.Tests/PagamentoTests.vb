@@ -29,7 +29,7 @@ Public Class PagamentoTests
     <Fact>
     Public Sub Pagamento_pelo_menu_grava_Outros_baixa_e_parcela_paga()
         Dim p = Entrar()
-        Dim conta = NovaConta("901")
+        Dim conta = NovaConta("811")
         Dim id = NovoLancamento("pagar", "Vencimentos", "PG-MENU", 2)
         Clicar(p.PagamentoToolStripMenuItem)
         Dim f = Aberto(Of frmPagamento)()
@@ -62,7 +62,7 @@ Public Class PagamentoTests
     <Fact>
     Public Sub Pagamento_pelo_botao_do_lancamento_paga_a_ultima_e_finaliza()
         Dim p = Entrar()
-        Dim conta = NovaConta("902")
+        Dim conta = NovaConta("812")
         Dim id = NovoLancamento("pagar", "Vencimentos", "PG-BOTAO", 1)
         Clicar(p.menuMovimentacaoContasPagarLancamento)
         Dim lp = Aberto(Of frmLanctoPagar)()
@@ -84,7 +84,7 @@ Public Class PagamentoTests
     <Fact>
     Public Sub Recebimento_pelo_menu_e_pelo_botao_finaliza_e_Salvar_recusa()
         Dim p = Entrar()
-        Dim conta = NovaConta("903")
+        Dim conta = NovaConta("813")
         Dim id = NovoLancamento("receber", "Recebimentos", "RC-1", 2)
         ' From the menu, the second instalment chosen in the instalment search.
         Clicar(p.RecebimentoToolStripMenuItem)
@@ -142,7 +142,7 @@ Public Class PagamentoTests
     <Fact>
     Public Sub Localizar_mostra_o_pagamento_anterior()
         Dim p = Entrar()
-        Dim conta = NovaConta("904")
+        Dim conta = NovaConta("814")
         Dim id = NovoLancamento("pagar", "Vencimentos", "PG-ANTES", 2)
         Clicar(p.PagamentoToolStripMenuItem)
         Dim f = Aberto(Of frmPagamento)()
