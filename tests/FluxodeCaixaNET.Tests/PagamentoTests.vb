@@ -58,7 +58,7 @@ Public Class PagamentoTests
         FecharTudo()
     End Sub
 
-    ''' <summary>The Pagamento button of frmLanctoPagar runs on the entry it shows (txtCodigoPrincipal).</summary>
+    ''' <summary>The Pagamento button of frmLanctoPagar pays the entry it shows; the entry then shows as finalised and is not saved again.</summary>
     <Fact>
     Public Sub Pagamento_pelo_botao_do_lancamento_paga_a_ultima_e_finaliza()
         Dim p = Entrar()
@@ -66,7 +66,7 @@ Public Class PagamentoTests
         Dim id = NovoLancamento("pagar", "Vencimentos", "PG-BOTAO", 1)
         Clicar(p.menuMovimentacaoContasPagarLancamento)
         Dim lp = Aberto(Of frmLanctoPagar)()
-        lp.txtCodigoPrincipal.Text = Format(id, "00000")
+        lp.LocalizarLanctoPagar(id)
         Clicar(lp.BttPagamento)
         Dim f = Aberto(Of frmPagamento)()
         Assert.True(f.Visible)
@@ -78,6 +78,12 @@ Public Class PagamentoTests
         End Using
         Assert.Equal("S", Valor("select pago from Vencimentos where IdLancamentos = @p0", id))
         Assert.Equal("S", Valor("select Finalizado from pagar where IdLancamento = @p0", id))
+        lp.LocalizarLanctoPagar(id)
+        Assert.Equal("Finalizado", lp.LblStatus.Text)
+        Using d As New Dialogos
+            Clicar(lp.BttSalvar)
+            Assert.Equal("Lançamento já finalizado, verifique o pagamento!", d.Ultima)
+        End Using
         FecharTudo()
     End Sub
 
