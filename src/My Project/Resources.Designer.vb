@@ -1,6 +1,3 @@
-Option Strict On
-Option Explicit On
-
 Namespace My.Resources
 
     <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "16.0.0.0"),
