@@ -132,7 +132,7 @@ Public Class AdminTests
         Dim r = Aberto(Of frmMySqlRestore)()
         r.txtArquivo.Text = arq
         Using d As New Dialogos(DialogResult.Yes)
-            Clicar(r.btRestaurar)
+            Clicar(r.btBackup)
             Assert.Equal("Backup restaurado com sucesso.", d.Ultima)
         End Using
         Assert.Equal("antes", Valor("select valor from configuracoes where nome = 'teste.backup'"))

@@ -1,7 +1,6 @@
 Imports System.Globalization
 Imports System.IO
 Imports System.Reflection
-Imports ClosedXML.Excel
 Imports CrystalDecisions.CrystalReports.Engine
 Imports FluxodeCaixa.NET
 
@@ -108,21 +107,10 @@ Public Class ListasTests
         Dim arquivo = Directory.GetFiles(pasta).SingleOrDefault
         If arquivo Is Nothing Then Return Nothing
         Assert.Equal("Arquivo " & pasta & "\" & Path.GetFileName(arquivo) & " exportado com sucesso.", mensagem)
-        Dim r As New Dictionary(Of String, Object) From {{"arquivo", Path.GetFileName(arquivo)}}
-        Using wb As New XLWorkbook(arquivo)
-            For Each c In wb.Worksheet(1).CellsUsed
-                r(If(c.Address.RowNumber <= 3, "A" & c.Address.RowNumber, CStr(c.WorksheetRow.Cell(1).Value) & "|" & c.Address.ColumnLetter)) = c.Value
-            Next
-        End Using
+        Dim r = Ler(arquivo)
+        r("arquivo") = Path.GetFileName(arquivo)
         Return r
     End Function
-
-    Private Shared Sub Confere(r As Dictionary(Of String, Object), ParamArray esperado() As Object)
-        For i = 0 To esperado.Length - 1 Step 2
-            Assert.True(r.ContainsKey(CStr(esperado(i))), CStr(esperado(i)))
-            Assert.Equal(esperado(i + 1), r(CStr(esperado(i))))
-        Next
-    End Sub
 
     <Fact>
     Public Sub Centro_de_custo_lista_a_parte_de_cada_centro_nas_parcelas_e_o_total_do_centro()
