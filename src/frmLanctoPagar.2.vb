@@ -35,6 +35,8 @@ Partial Public Class frmLanctoPagar
         BttSalvar.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
 
         Me.txtcfop.Text = ""
+        ' The tax boxes get back their zero value, which the UPDATE of the next Salvar converts.
+        Me.txticms.Text = "0,00" : Me.txtdescicms.Text = "0,00" : Me.txtDifAliq.Text = "0,00" : Me.txtValorDif.Text = "0,00"
         cbTipoDocumento.Focus()
 
     End Sub
@@ -328,8 +330,10 @@ Partial Public Class frmLanctoPagar
                 classMySQL.Executar(sSQL, True, True, 0)
 
                 ' The child tables are keyed on txtCodigoPrincipal, so it must be filled with the
-                ' new five-digit id before the saves below run.
+                ' new five-digit id before the saves below run; txtCodigo shows it, so a second
+                ' Salvar updates this entry.
                 If txtCodigoPrincipal.Text.Length = 0 Then txtCodigoPrincipal.Text = Format(classPrincipal.GetLastInsertID("pagar"), "00000")
+                txtCodigo.Text = txtCodigoPrincipal.Text
 
                 If lvItem.Items.Count > 0 Then SalvarCusto("I")
                 If lvItemVenc.Items.Count > 0 Then SalvarVencimento()

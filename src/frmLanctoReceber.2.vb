@@ -39,8 +39,10 @@ Partial Public Class frmLanctoReceber
                 ssql &= classPrincipal.usuario.id & ", NOW())"
                 classMySQL.Executar(ssql, True, True)
                 ' The child tables are keyed by txtCodigoPrincipal, so it must be filled before
-                ' the child saves below run. A new id of 42 becomes "00042".
+                ' the child saves below run. A new id of 42 becomes "00042". txtCodigo shows it, so a
+                ' second Salvar updates this entry.
                 If txtCodigoPrincipal.Text.Length = 0 Then txtCodigoPrincipal.Text = Format(classPrincipal.GetLastInsertID("receber"), "00000")
+                txtCodigo.Text = txtCodigoPrincipal.Text
 
                 If lvItem.Items.Count > 0 Then SalvarCusto()
                 If lvItemVenc.Items.Count > 0 Then SalvarVencimento()
@@ -59,6 +61,7 @@ Partial Public Class frmLanctoReceber
                 ssql &= "     DataEmissao = '" & Format(dtpDataEmissao.Value, "yyyy-MM-dd HH:mm:ss") & "', "
                 ssql &= "     Tipo = 3, "
                 ssql &= "     Contrato = '" & SqlTexto(Trim(txtNumeroContrato.Text)) & "', "
+                ssql &= "     ValorDocumento = '" & classPrincipal.SetDoubleMySql(CDbl(txtValorTotCusto.Text)) & "', "
                 ssql &= "     IdUsuario = " & classPrincipal.usuario.id & ", DataAlteracao = NOW(), "
                 ssql &= "     Complemento = '" & SqlTexto(Trim(txtComplementoHistorico.Text)) & "' "
                 ssql &= " Where IdLancamento = '" & SqlTexto(Trim(txtCodigo.Text)) & "'"

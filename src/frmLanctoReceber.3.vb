@@ -166,6 +166,7 @@ Partial Public Class frmLanctoReceber
     Private Sub BttNovo_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BttNovo.Click
         LimparCampos()
         chkContabilAuto.Checked = True
+        LblStatus.Text = ""
     End Sub
 
     Private Sub BttExcluir_Click(sender As System.Object, e As System.EventArgs) Handles BttExcluir.Click

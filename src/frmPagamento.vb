@@ -31,7 +31,7 @@ Public Class frmPagamento
         Call classPrincipal.LimparForm(Me)
         Me.btSalvar.Enabled = True
 
-        If classMySQL.Consultar("SELECT Descricao FROM " & strLancto & " WHERE IdLancamento = @p0 AND Simples = 'N'", rs, True, id) Then
+        If classMySQL.Consultar("SELECT Descricao FROM " & strLancto & " WHERE IdLancamento = @p0", rs, True, id) Then
             If rs.RecordCount > 0 Then
                 Me.txtCodigo.Text = Format(id, "00000")
                 Me.txtDescricaoLancto.Text = rs.Fields("Descricao").Value.ToString

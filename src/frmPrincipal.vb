@@ -462,6 +462,10 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub frmPrincipal_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' The screens shown with Show(Me) close with the main window (Mono leaves them open otherwise).
+        For Each frm As Form In Me.OwnedForms
+            frm.Close()
+        Next
         GravaRastreamento("Saiu do Modulo Fluxo de Caixa.")
         ' Closed only when open, so a connection that is already closed is left alone.
         If dbConnection.State = ObjectStateEnum.adStateOpen Then

@@ -15,8 +15,8 @@ Public Class frmAtualizacaoAutomatica
         Me.Controls.Add(lblStatus)
     End Sub
 
-    ''' <summary>Copies the files listed in update.dat into the program's folder (a file in use is first renamed to
-    ''' .old), then starts the program again and ends this one.</summary>
+    ''' <summary>Copies the files listed in update.dat into the program's folder and its sub-folders (a file in use is
+    ''' first renamed to .old), then starts the program again and ends this one.</summary>
     Public Sub ExecutarAtualizacao()
         Dim pasta As String = PastaAtualizacao()
         Try
@@ -25,6 +25,7 @@ Public Class frmAtualizacaoAutomatica
                 Dim destino As String = Path.Combine(classMySQL.PastaPrograma, nome)
                 lblStatus.Text = "Atualizando " & nome & "..."
                 Me.Refresh()
+                Directory.CreateDirectory(Path.GetDirectoryName(destino))
                 If File.Exists(destino) Then
                     If File.Exists(destino & ".old") Then File.Delete(destino & ".old")
                     File.Move(destino, destino & ".old")

@@ -55,14 +55,16 @@ Public Module modUpdate
         End Try
     End Sub
 
-    ''' <summary>Writes the list of the update folder's files and this program's version (pArquivos: "list;version"
-    ''' file names; pPasta: another folder than the settings' one).</summary>
+    ''' <summary>Writes the list of the update folder's files, its sub-folders' by their relative path, and this
+    ''' program's version (pArquivos: "list;version" file names; pPasta: another folder than the settings' one).</summary>
     Public Sub MontaUpdateDat(pArquivos As String, pPasta As String)
         Dim nomes() As String = pArquivos.Split(";"c)
         Dim pasta As String = If(pPasta = "", PastaAtualizacao(), pPasta)
         Try
-            Dim lista = From arq In Directory.GetFiles(pasta) Where Not nomes.Contains(Path.GetFileName(arq)) And Path.GetFileName(arq) <> classMySQL.ArquivoConfiguracao
-                        Select Path.GetFileName(arq) & ";" & New FileInfo(arq).Length
+            Dim lista = From arq In Directory.GetFiles(pasta, "*", SearchOption.AllDirectories)
+                        Let nome = arq.Substring(pasta.Length).TrimStart(Path.DirectorySeparatorChar, Path.AltDirectorySeparatorChar)
+                        Where Not nomes.Contains(nome) And nome <> classMySQL.ArquivoConfiguracao
+                        Select nome & ";" & New FileInfo(arq).Length
             File.WriteAllLines(Path.Combine(pasta, nomes(0)), lista.ToArray)
             File.WriteAllText(Path.Combine(pasta, nomes(1)), VersaoAtual().ToString)
             MsgBox("Arquivos " & pArquivos & " gerados em " & pasta & ".", MsgBoxStyle.Information, "Atualização Automática")

@@ -24,10 +24,11 @@ Public Class AtualizacaoTests
         Dispose()
         Directory.CreateDirectory(pasta)
         File.WriteAllText(Path.Combine(pasta, "FluxodeCaixaNET.exe"), "x")
+        File.WriteAllText(Path.Combine(Directory.CreateDirectory(Path.Combine(pasta, "db")).FullName, "schema.sql"), "xy")
         Using d As New Dialogos
             Clicar(p.GerarUpdatedatToolStripMenuItem)
         End Using
-        Assert.Equal({"FluxodeCaixaNET.exe;1"}, File.ReadAllLines(Path.Combine(pasta, "update.dat")))
+        Assert.Equal({Path.Combine("db", "schema.sql") & ";2", "FluxodeCaixaNET.exe;1"}, File.ReadAllLines(Path.Combine(pasta, "update.dat")).OrderBy(Function(l) l))
         Assert.Equal(Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString, File.ReadAllText(Path.Combine(pasta, "version.dat")))
         Assert.Equal("O sistema já está atualizado!", Verificar(p))
         FecharTudo()
@@ -45,15 +46,18 @@ Public Class AtualizacaoTests
         Dim p = Entrar()
         Dispose()
         Directory.CreateDirectory(pasta)
-        File.WriteAllText(Path.Combine(pasta, "leiame-nova-versao.txt"), "nova")
-        File.WriteAllLines(Path.Combine(pasta, "update.dat"), {"leiame-nova-versao.txt;4"})
+        Dim nome = Path.Combine("novidades", "leiame-nova-versao.txt")
+        File.WriteAllText(Path.Combine(Directory.CreateDirectory(Path.Combine(pasta, "novidades")).FullName, "leiame-nova-versao.txt"), "nova")
+        File.WriteAllLines(Path.Combine(pasta, "update.dat"), {nome & ";4"})
         File.WriteAllText(Path.Combine(pasta, "version.dat"), "99.0.0.0")
         Assert.StartsWith("Existem atualizações disponíveis!", Verificar(p, DialogResult.No))
-        Dim copia = Path.Combine(classMySQL.PastaPrograma, "leiame-nova-versao.txt")
-        If File.Exists(copia) Then File.Delete(copia)
+        Dim copia = Path.Combine(classMySQL.PastaPrograma, nome)
+        If Directory.Exists(Path.GetDirectoryName(copia)) Then Directory.Delete(Path.GetDirectoryName(copia), True)
         Dim frm As New AutoUpdate.frmAtualizacaoAutomatica
         frm.Show(p)
-        frm.ExecutarAtualizacao()
+        Using d As New Dialogos
+            frm.ExecutarAtualizacao()
+        End Using
         Assert.Equal("nova", File.ReadAllText(copia))
         FecharTudo()
     End Sub

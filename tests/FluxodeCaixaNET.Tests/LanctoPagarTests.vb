@@ -230,8 +230,11 @@ Public Class LanctoPagarTests
     End Sub
 
     <Fact>
-    Public Sub Anexar_arquivo_copia_para_a_pasta_do_lancamento_e_lista()
-        Dim f = Salvo("NF-1007")
+    Public Sub Salvar_de_novo_nao_duplica_e_anexar_copia_para_a_pasta_do_lancamento_e_lista()
+        Dim f = Novo("NF-1007")
+        Salvar(f)
+        Salvar(f)
+        Assert.Equal("1 1", Valor("select concat_ws(' ', count(*), (select count(*) from Vencimentos where IdLancamentos = max(IdLancamento))) from pagar where NumeroDocumento = 'NF-1007'"))
         ' The program's folder is the entry assembly's (here the test runner's); the test leaves nothing there.
         Dim arq = Path.Combine(Path.GetDirectoryName(Assembly.GetEntryAssembly.Location), "Arq")
         Dim pasta = Path.Combine(arq, "IdLanc_" & f.txtCodigo.Text)

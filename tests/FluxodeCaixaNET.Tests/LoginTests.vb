@@ -48,11 +48,12 @@ Public Class LoginTests
     End Sub
 
     <Fact>
-    Public Sub Sair_fecha_a_janela_principal()
+    Public Sub Sair_fecha_a_janela_principal_e_as_telas_abertas()
         Dim p = Entrar()
+        Clicar(p.ConfiguraçõesToolStripMenuItem)
         Clicar(p.SairToolStripMenuItem)
         Assert.True(p.IsDisposed)
-        Assert.Null(Aberto(Of frmPrincipal))
+        Assert.Empty(Application.OpenForms)
     End Sub
 
     <Fact>

@@ -129,6 +129,26 @@ Public Class PagamentoTests
     End Sub
 
     <Fact>
+    Public Sub Simplificados_sao_pagos_e_recebidos()
+        Dim p = Entrar()
+        Dim conta = NovaConta("815")
+        For Each t In {({"pagar", "Vencimentos"}), ({"receber", "Recebimentos"})}
+            Dim id = NovoLancamento(t(0), t(1), "PG-SIMPLES-" & t(0), 1)
+            Executar("update " & t(0) & " set Simples = 'S' where IdLancamento = @p0", id)
+            Clicar(If(t(0) = "pagar", p.PagamentoToolStripMenuItem, p.RecebimentoToolStripMenuItem))
+            Dim f = Aberto(Of frmPagamento)()
+            Using d As New Dialogos
+                f.txtCodigo.Text = CStr(id) : Tecla(f.txtCodigo, Keys.Enter)
+                f.LocalizarContaCorrente(conta)
+                f.lvVencimentos.Items(0).Checked = True
+                Clicar(f.btSalvar)
+            End Using
+            Assert.Equal("S", Valor("select Finalizado from " & t(0) & " where IdLancamento = @p0", id))
+        Next
+        FecharTudo()
+    End Sub
+
+    <Fact>
     Public Sub Sem_conta_diz_o_que_falta_e_nada_grava()
         Dim p = Entrar()
         Dim id = NovoLancamento("pagar", "Vencimentos", "PG-SEMCONTA", 1)

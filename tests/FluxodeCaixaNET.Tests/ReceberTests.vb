@@ -27,6 +27,11 @@ Public Class ReceberTests
         f.txtCodigoFornecedor.Text = "5501" : Tecla(f.txtCodigoFornecedor, Keys.Enter)
         f.txtCodigoHistorico.Text = "5501" : Tecla(f.txtCodigoHistorico, Keys.Enter)
         f.LocalizarContrato(5501)
+        Valores(f, custo, vencimentos)
+    End Sub
+
+    ''' <summary>One cost, due dates and one cost centre added to the entry on screen.</summary>
+    Private Shared Sub Valores(f As frmLanctoReceber, custo As String, ParamArray vencimentos() As String)
         f.TabControl1.SelectedTab = f.TabPage1
         f.txtCodCusto.Text = "1" : Tecla(f.txtCodCusto, Keys.Enter)
         f.txtValorCusto.Text = custo : Clicar(f.btnAdicionar)
@@ -84,14 +89,38 @@ Public Class ReceberTests
             Assert.Equal("LocalizarLanctoReceber", Aberto(Of Apoio.UI.frmPesquisaSimples).p2MetodoOrigem)
             f.LocalizarLanctoReceber(CDbl(id))
             f.txtComplementoHistorico.Text = "ALTERADO"
+            For Each lv In {f.lvItem, f.lvItemVenc, f.lvItemCentroCusto}
+                lv.Items(0).Selected = True
+                lv.GetType.GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lv, {EventArgs.Empty})
+            Next
+            Valores(f, "120,00", "120,00")
             Clicar(f.BttSalvar)
-            Assert.Equal("ALTERADO", Valor("select Complemento from receber where IdLancamento = @p0 and DataAlteracao is not null", id))
+            Assert.Equal("ALTERADO 120.00", Valor("select concat_ws(' ', Complemento, ValorDocumento) from receber where IdLancamento = @p0 and DataAlteracao is not null", id))
             Clicar(f.BttExcluir)
             Assert.Equal("Registros Excluidos com sucesso.", d.Ultima)
         End Using
         Assert.Equal(0L, Valor("select (select count(*) from receber where IdLancamento = @p0) + (select count(*) from recebervalor where IdLancamento = @p0)" &
                                 " + (select count(*) from Recebimentos where IdLancamentos = @p0) + (select count(*) from recebercentrocusto where IdLancamento = @p0)" &
                                 " + (select count(*) from contabilidade where Tabela = 3 and IdTabela = @p0)", id))
+        FecharTudo()
+    End Sub
+
+    <Fact>
+    Public Sub Salvar_de_novo_nao_duplica_e_Novo_depois_de_finalizado_salva()
+        Dim f = Abrir()
+        Using d As New Dialogos
+            Preencher(f, "REC-6", "30,00", "30,00")
+            Clicar(f.BttSalvar)
+            Clicar(f.BttSalvar)
+            Assert.Equal("1 1", Valor("select concat_ws(' ', count(*), (select count(*) from Recebimentos where IdLancamentos = max(IdLancamento))) from receber where NumeroDocumento = 'REC-6'"))
+            Executar("update receber set Finalizado = 'S' where NumeroDocumento = 'REC-6'")
+            f.LocalizarLanctoReceber(CDbl(f.txtCodigo.Text))
+            Assert.Equal("Finalizado", f.LblStatus.Text)
+            Preencher(f, "REC-7", "40,00", "40,00")
+            Clicar(f.BttSalvar)
+            Assert.Equal("Dados salvos com sucesso.", d.Ultima)
+        End Using
+        Assert.Equal(1L, Valor("select count(*) from receber where NumeroDocumento = 'REC-7'"))
         FecharTudo()
     End Sub
 
@@ -153,7 +182,6 @@ Public Class ReceberTests
         Using d As New Dialogos, escolha As New Timer With {.Interval = 50}
             Preencher(f, "REC-5", "20,00", "20,00")
             Clicar(f.BttSalvar)
-            f.LocalizarLanctoReceber(CDbl(f.txtCodigoPrincipal.Text))
             Dim pasta = "C:/NF/IdLanc" & f.txtCodigo.Text
             If Directory.Exists(pasta) Then Directory.Delete(pasta, True)
             f.TabControl1.SelectedTab = f.TabPage4
