@@ -462,15 +462,20 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub frmPrincipal_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' The screens shown with Show(Me) close with the main window (Mono leaves them open otherwise).
-        For Each frm As Form In Me.OwnedForms
-            frm.Close()
-        Next
+        ' The screens shown with Show(Me), and the windows they show in turn, close with the main window (Mono leaves them open otherwise).
+        FecharTelas(Me)
         GravaRastreamento("Saiu do Modulo Fluxo de Caixa.")
         ' Closed only when open, so a connection that is already closed is left alone.
         If dbConnection.State = ObjectStateEnum.adStateOpen Then
             dbConnection.Close()
         End If
+    End Sub
+
+    Private Sub FecharTelas(frmDona As Form)
+        For Each frm As Form In frmDona.OwnedForms
+            FecharTelas(frm)
+            frm.Close()
+        Next
     End Sub
 
     Private Sub ConciliaçãoBancariaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ConciliaçãoBancariaToolStripMenuItem.Click
