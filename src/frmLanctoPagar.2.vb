@@ -36,7 +36,10 @@ Partial Public Class frmLanctoPagar
 
         Me.txtcfop.Text = ""
         ' The tax boxes get back their zero value, which the UPDATE of the next Salvar converts.
-        Me.txticms.Text = "0,00" : Me.txtdescicms.Text = "0,00" : Me.txtDifAliq.Text = "0,00" : Me.txtValorDif.Text = "0,00"
+        Me.txticms.Text = "0,00"
+        Me.txtdescicms.Text = "0,00"
+        Me.txtDifAliq.Text = "0,00"
+        Me.txtValorDif.Text = "0,00"
         cbTipoDocumento.Focus()
 
     End Sub

@@ -61,6 +61,10 @@ Public Module Ambiente
         c.GetType.GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyEventArgs(k)})
     End Sub
 
+    Public Sub DuploClique(c As Control)
+        c.GetType.GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
     ''' <summary>The open form of type T (the newest one).</summary>
     Public Function Aberto(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T).LastOrDefault

@@ -150,7 +150,7 @@ Public Class LanctoPagarTests
         f.txtComplementoHistorico.Text = "PAPEL A3"
         f.TabControl1.SelectedTab = f.TabPage2
         f.lvItemVenc.Items(0).Selected = True
-        f.lvItemVenc.GetType.GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.lvItemVenc, {EventArgs.Empty})
+        DuploClique(f.lvItemVenc)
         Using d As New Dialogos
             Vencimento(f, 30, "600,00")
             Vencimento(f, 60, "400,00")

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Apoio.UI
 Imports FluxodeCaixa.NET
 
@@ -78,7 +77,7 @@ Public Class PesquisaTests
         s.txtFiltro.Text = "PESQ CONTA"
         Assert.Equal({"P1", "P2"}, s.lvResultado.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         s.lvResultado.Items(1).Selected = True
-        s.lvResultado.GetType.GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s.lvResultado, {EventArgs.Empty})
+        DuploClique(s.lvResultado)
         Assert.True(s.IsDisposed)
         Assert.Equal("PESQ CONTA B", f.txtDescricaoConta.Text)
         Assert.Equal("8.2", f.txtConta.Text)

@@ -91,7 +91,7 @@ Public Class ReceberTests
             f.txtComplementoHistorico.Text = "ALTERADO"
             For Each lv In {f.lvItem, f.lvItemVenc, f.lvItemCentroCusto}
                 lv.Items(0).Selected = True
-                lv.GetType.GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lv, {EventArgs.Empty})
+                DuploClique(lv)
             Next
             Valores(f, "120,00", "120,00")
             Clicar(f.BttSalvar)
