@@ -45,11 +45,12 @@ Public Class frmCadastroCentroCusto
                 Me.chkAnalitico.Checked = rs.Fields("analitico").Value
             End If
         End If
+        rs.Close()
     End Sub
 
     Private Sub TxtCodigo_KeyDown(sender As Object, e As KeyEventArgs) Handles txtCodigo.KeyDown
         If e.KeyCode = Keys.Enter And Me.txtCodigo.Text.Length > 0 Then
-            Call Localizar(Me.txtCodigo.Text)
+            Call Localizar(Val(Me.txtCodigo.Text))
         ElseIf e.KeyCode = Keys.F3 Then
             Call modPesquisa.PesquisarCentroCusto(Me, "Localizar", "")
         End If
@@ -136,6 +137,7 @@ Public Class frmCadastroCentroCusto
                 Me.txtConta.Text = rs.Fields("conta_impressao").Value.ToString
             End If
         End If
+        rs.Close()
     End Sub
 
     Private Sub BtPesqConta_Click(sender As Object, e As EventArgs) Handles btPesqConta.Click
@@ -158,6 +160,7 @@ Public Class frmCadastroCentroCusto
         If classMySQL.Consultar(strSQL, rsUsado, True) Then
             If rsUsado.RecordCount > 0 Then
                 MsgBox("Centro de Custo não poder ser excluido.", MsgBoxStyle.Information)
+                rsUsado.Close()
                 Exit Sub
             End If
         End If
@@ -213,6 +216,7 @@ Public Class frmCadastroCentroCusto
                 End If
             Else
                 MsgBox("Sem registros para imprimir.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Atenção")
+                rs.Close()
                 frm.Close() : Exit Sub
             End If
         End If

@@ -69,9 +69,8 @@ Partial Public Class frmLanctoReceber
 
                 If lvItem.Items.Count > 0 Then SalvarCusto()
                 If lvItemVenc.Items.Count > 0 Then SalvarVencimento()
-                ' On update, accounting is reposted whenever centre-cost rows exist, whatever the
-                ' checkbox says.
-                If lvItemCentroCusto.Items.Count > 0 Then SalvarCentroCusto() : SalvarContabil()
+                ' As on insert, accounting is reposted only when automatic posting is checked.
+                If lvItemCentroCusto.Items.Count > 0 Then SalvarCentroCusto() : If chkContabilAuto.Checked Then SalvarContabil()
             End If
         End If
         rs.Close()
@@ -176,6 +175,10 @@ Partial Public Class frmLanctoReceber
         classMySQL.Executar(ssql, True, True)
 
         For i = 0 To lvItemCentroCusto.Items.Count - 1
+            ' A centre that is not found posts with no account, not with the previous line's.
+            cIdPlano = 0
+            cContaContabil = ""
+            cDescPlano = ""
             ssql = "Select * from centro_custo where id = '" & SqlTexto(lvItemCentroCusto.Items(i).SubItems(0).Text) & "'"
             If classMySQL.Consultar(ssql, rs, True) Then
                 If rs.RecordCount > 0 Then

@@ -182,16 +182,19 @@ Partial Public Class frmLanctoReceber
                 Executar("START TRANSACTION", True, True)
 
                 'Se na exclusão das  parcelas. 
-                If Executar("Delete from `Receber` where Idlancamento = " & txtCodigoPrincipal.Text & " AND simples = 'N'", True, True) Then
-                    'exclui recebimentos e conta a receber.
-                    Executar("Delete from `Recebimentos` where Idlancamentos = " & txtCodigoPrincipal.Text & "", True, True)
-                    Executar("Delete from `ReceberValor` where Idlancamento = " & txtCodigoPrincipal.Text & "", True, True)
-                    Executar("Delete from `ReceberCentroCusto` where Idlancamento = " & txtCodigoPrincipal.Text & "", True, True)
-                    Executar("Delete from `Contabilidade` where IdTabela = " & txtCodigoPrincipal.Text & " And tabela = 3", True, True)
+                'exclui recebimentos e conta a receber.
+                ' If any delete fails, the transaction is rolled back and nothing is deleted.
+                If Executar("Delete from `Receber` where Idlancamento = " & txtCodigoPrincipal.Text & " AND simples = 'N'", True, True) _
+                    AndAlso Executar("Delete from `Recebimentos` where Idlancamentos = " & txtCodigoPrincipal.Text & "", True, True) _
+                    AndAlso Executar("Delete from `ReceberValor` where Idlancamento = " & txtCodigoPrincipal.Text & "", True, True) _
+                    AndAlso Executar("Delete from `ReceberCentroCusto` where Idlancamento = " & txtCodigoPrincipal.Text & "", True, True) _
+                    AndAlso Executar("Delete from `Contabilidade` where IdTabela = " & txtCodigoPrincipal.Text & " And tabela = 3", True, True) Then
 
                     Executar("COMMIT", True, True)
                     MsgBox("Registros Excluidos com sucesso.", MsgBoxStyle.Information)
                     Me.BttNovo.PerformClick()
+                Else
+                    Executar("ROLLBACK", True, True)
                 End If
             End If
         Else
@@ -223,6 +226,7 @@ Partial Public Class frmLanctoReceber
                 txtSomar_Subtrair.Text = _rs.Fields("sinal").Value.ToString
             End If
         End If
+        _rs.Close()
     End Sub
 
     Private Sub txtCodCusto_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtCodCusto.KeyDown
@@ -408,7 +412,7 @@ Partial Public Class frmLanctoReceber
                     ContaFormatada = ContaFormatada & "." & Mid(Conta, i, 1)
                     conta_CtaMascarada += 2
                 Else
-                    If Asc(Trim(Mid(Conta, i, 1))) < 48 Or Asc(Trim(Mid(Conta, i, 1))) > 57 Then
+                    If Asc(Mid(Conta, i, 1)) < 48 Or Asc(Mid(Conta, i, 1)) > 57 Then
                         Return ""
                     Else
                         ContaFormatada = ContaFormatada & Mid(Conta, i, 1)
@@ -437,6 +441,7 @@ Partial Public Class frmLanctoReceber
                 txtDescrCentroCusto.Text = pqCentroCusto.Fields("descricao").Value.ToString
             End If
         End If
+        pqCentroCusto.Close()
     End Sub
     Public Sub LocalizarCentroCustoString(ByVal id_string As String)
         Dim strSQL = "Select * from centro_custo where id_string='" & Replace(Replace(id_string, "\", "\\"), "'", "''") & "' and ativo=1 And analitico=1"
@@ -453,6 +458,7 @@ Partial Public Class frmLanctoReceber
                 txtDescrCentroCusto.Text = pqCentro_Custo.Fields("descricao").Value.ToString
             End If
         End If
+        pqCentro_Custo.Close()
     End Sub
 
     Private Sub btPesqCentroCusto_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btPesqCentroCusto.Click

@@ -66,19 +66,26 @@ Partial Public Class frmLanctoReceber
             vResultado = openFile.ShowDialog
             If vResultado <> Windows.Forms.DialogResult.OK Then Exit Sub
 
-            ' File.Copy does not overwrite, so an existing file of the same name must be deleted
-            ' first; if the user declines, nothing is copied.
-            If IO.File.Exists(local & "\" & openFile.SafeFileName) Then
-                If MsgBox("Já existe um arquivo (" & openFile.SafeFileName & ") na pasta! Deseja exclui-lo?", vbYesNo + vbQuestion, "Confirmação de exclusão") = vbYes Then
-                    IO.File.Delete(local & "\" & openFile.SafeFileName)
-                Else
-                    Exit Sub
-                End If
-            End If
+            ' Every chosen file is copied. One chosen from the entry's own folder is already
+            ' attached and stays as it is.
+            For Each arquivo As String In openFile.FileNames
+                Dim nome As String = IO.Path.GetFileName(arquivo)
+                If IO.Path.GetFullPath(arquivo) = IO.Path.GetFullPath(IO.Path.Combine(local, nome)) Then Continue For
 
-            If vResultado = Windows.Forms.DialogResult.OK Then
-                IO.File.Copy(openFile.FileName, local & "\" & openFile.SafeFileName)
-            End If
+                ' File.Copy does not overwrite, so an existing file of the same name must be deleted
+                ' first; if the user declines, nothing more is copied.
+                If IO.File.Exists(local & "\" & nome) Then
+                    If MsgBox("Já existe um arquivo (" & nome & ") na pasta! Deseja exclui-lo?", vbYesNo + vbQuestion, "Confirmação de exclusão") = vbYes Then
+                        IO.File.Delete(local & "\" & nome)
+                    Else
+                        Exit Sub
+                    End If
+                End If
+
+                If vResultado = Windows.Forms.DialogResult.OK Then
+                    IO.File.Copy(arquivo, local & "\" & nome)
+                End If
+            Next
             ' The list is refreshed from the folder, so it shows every file there, not only the
             ' one just copied.
             AdicionarArquivo(local)

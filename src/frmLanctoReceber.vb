@@ -107,7 +107,7 @@ Partial Public Class frmLanctoReceber
         End If
 
         ' A matching row with bloqueado = "S" means blocked, and no row at all means closed. If
-        ' the query itself fails, neither check runs and the save goes ahead.
+        ' the query itself fails, its error has been shown and nothing is saved.
         strSQL = "select * from bloquear "
         strSQL = strSQL & " where Dia = " & dtpDataLancamento.Value.Day
         strSQL = strSQL & " and Mes = " & dtpDataLancamento.Value.Month
@@ -118,20 +118,27 @@ Partial Public Class frmLanctoReceber
             If rs2.RecordCount > 0 Then
                 If Trim(rs2("bloqueado").Value.ToString) = "S" Then
                     MsgBox("Esse período está bloqueado.", MsgBoxStyle.Exclamation, "Atenção")
+                    rs2.Close()
                     Exit Sub
                 End If
             Else
                 MsgBox("Esse período está fechado.", MsgBoxStyle.Exclamation, "Atenção")
+                rs2.Close()
                 Exit Sub
             End If
+        Else
+            Exit Sub
         End If
         rs2.Close()
 
-        SalvarLancamento()
+        ' An error raised by a check above is reported below, and nothing is saved.
+        If Err.Number = 0 Then SalvarLancamento()
 
         If Err.Number <> 0 Then
             MsgBox("Não foi possível completar: Mensagem N°: " & Err.Number & " (" & Err.Description & ")", _
                    MsgBoxStyle.Critical, "Erro")
+            ' What SalvarLancamento wrote after its START TRANSACTION is undone.
+            classMySQL.Executar("ROLLBACK", True, True)
         Else
             MsgBox("Dados salvos com sucesso.", MsgBoxStyle.Information, "Salvo.")
         End If
@@ -140,12 +147,13 @@ Partial Public Class frmLanctoReceber
         Dim strSQL As String
         Dim rs As Recordset
 
-        ' Only active payees are found. The code and name are cleared first, so an unknown id
-        ' leaves them blank.
+        ' Only active payees are found. The code, name and account are cleared first, so an
+        ' unknown id leaves them blank.
         strSQL = "select nome, conta_ctb from " & classPrincipal.strBD_Fornecedor & ".fornecedor where id=" + CStr(id) + " and ativo = 1"
         rs = New Recordset
         txtCodigoFornecedor.Text = ""
         txtDescricaoFornecedor.Text = ""
+        txtContaContabil.Text = ""
 
         If classMySQL.Consultar(strSQL, rs, True) Then
             If rs.RecordCount > 0 Then
@@ -155,6 +163,7 @@ Partial Public Class frmLanctoReceber
                 txtContaContabil.Text = rs("conta_ctb").Value.ToString
             End If
         End If
+        rs.Close()
 
     End Sub
 
@@ -172,8 +181,10 @@ Partial Public Class frmLanctoReceber
         ' number.
         If classMySQL.Consultar(strSQL, rs, False) Then
             If rs.RecordCount > 0 Then
+                rs.Close()
                 Return False
             Else
+                rs.Close()
                 Return True
             End If
         Else

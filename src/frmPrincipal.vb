@@ -159,12 +159,12 @@ Public Class frmPrincipal
         End If
 
         '-- Configurações do Sistema que variam entre bancos de dados (aqui é feita a atualização)
-        Dim strVersaoExecutavel As String = Application.ProductVersion
+        Dim strVersaoExecutavel As String = My.Application.Info.Version.ToString
         Dim strVersaoBanco As Object = GetConfig("sistema.versaoExecutavel", "0.0.0.0")
-        ' Runs only when the executable is newer than the version stored in the database. The
-        ' stored value is raised first, so the menu structure is rewritten once per new executable
-        ' version.
-        If strVersaoExecutavel > strVersaoBanco Then
+        ' Runs only when the executable is newer than the version stored in the database, part by
+        ' part as numbers (1.10 is newer than 1.9). The stored value is raised first, so the menu
+        ' structure is rewritten once per new executable version.
+        If New Version(strVersaoExecutavel) > New Version(strVersaoBanco) Then
             TelaEspera = New frmAguarde("Atualizando estrutura padrão dos menus do sistema...")
             TelaEspera.Show(Me)
 
@@ -212,6 +212,7 @@ Public Class frmPrincipal
 
             Loop
         End If
+        objRs.Close()
 
     End Sub
     ''' <summary>

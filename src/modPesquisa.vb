@@ -485,7 +485,8 @@ Module modPesquisa
                                                                {"Data", "C"}, _
                                                                {"Conta", "E"}, _
                                                                {"D/C", "E"}, _
-                                                               {"Cód HP", "Descrição HP"}, _
+                                                               {"Cód HP", "E"}, _
+                                                               {"Descrição HP", "E"}, _
                                                                {"Origem", "E"}, _
                                                                {"R", "E"}, _
                                                                {"S", "E"}, _
@@ -831,7 +832,7 @@ Module modPesquisa
         frmPes.p3Tabela = "`receber`"
         ' Only entries with Simples = 'N' are listed. PesquisarLanctoReceberSimples lists the 'S'
         ' ones, so the two searches never show the same row.
-        frmPes.p4CriterioOpcional = "`Simples` = 'N'"
+        frmPes.p4CriterioOpcional = "`Simples` = 'N'" & IIf(pCriterioOpcional.Length > 0, " and " & pCriterioOpcional, "")
         frmPes.p5OrdemListagem = ""
         frmPes.p6Colunas = p6_lancamento_Receber_colunas
         frmPes.p7ColunasLista = p7_lancamento_Receber_colunasLista
@@ -849,7 +850,7 @@ Module modPesquisa
         frmPes.p3Tabela = "`Receber`"
         ' This is the complement of PesquisarLanctoReceber: only entries with Simples = 'S' are
         ' listed.
-        frmPes.p4CriterioOpcional = "`Simples` = 'S'"
+        frmPes.p4CriterioOpcional = "`Simples` = 'S'" & IIf(pCriterioOpcional.Length > 0, " and " & pCriterioOpcional, "")
         frmPes.p5OrdemListagem = ""
         frmPes.p6Colunas = p6_lancamento_ReceberSimples_colunas
         frmPes.p7ColunasLista = p7_lancamento_ReceberSimples_colunasLista
@@ -867,7 +868,7 @@ Module modPesquisa
         frmPes.p3Tabela = "`pagar`"
         ' Only payables with Simples = 'N' are listed. PesquisarLanctoPagarSimples covers the 'S'
         ' ones.
-        frmPes.p4CriterioOpcional = "`Simples` = 'N'"
+        frmPes.p4CriterioOpcional = "`Simples` = 'N'" & IIf(pCriterioOpcional.Length > 0, " and " & pCriterioOpcional, "")
         frmPes.p5OrdemListagem = ""
         frmPes.p6Colunas = p6_lancamento_pagar_colunas
         frmPes.p7ColunasLista = p7_lancamento_pagar_colunasLista
@@ -886,7 +887,7 @@ Module modPesquisa
         ' Vencimentos rows are paired with their pagar entry through IdLancamento. Only
         ' instalments with Status 'Aprovado' and pago 'N' are listed, so paid or unapproved
         ' instalments never appear.
-        frmPes.p4CriterioOpcional = "pagar.IdLancamento=Vencimentos.IdLancamentos and Vencimentos.Status = 'Aprovado' and Vencimentos.pago = 'N'"
+        frmPes.p4CriterioOpcional = "pagar.IdLancamento=Vencimentos.IdLancamentos and Vencimentos.Status = 'Aprovado' and Vencimentos.pago = 'N'" & IIf(pCriterioOpcional.Length > 0, " and " & pCriterioOpcional, "")
         frmPes.p5OrdemListagem = ""
         frmPes.p6Colunas = p6_Vencimento_pagar_colunas
         frmPes.p7ColunasLista = p7_Vencimento_pagar_colunasLista
@@ -904,7 +905,7 @@ Module modPesquisa
         frmPes.p3Tabela = "`Recebimentos`, `receber`"
         ' Unlike PesquisarVencPagar, there is no Status condition here: every unpaid Recebimentos
         ' row linked to a receber entry is listed.
-        frmPes.p4CriterioOpcional = "receber.IdLancamento=Recebimentos.IdLancamentos and Recebimentos.pago = 'N'"
+        frmPes.p4CriterioOpcional = "receber.IdLancamento=Recebimentos.IdLancamentos and Recebimentos.pago = 'N'" & IIf(pCriterioOpcional.Length > 0, " and " & pCriterioOpcional, "")
         frmPes.p5OrdemListagem = ""
         frmPes.p6Colunas = p6_Vencimento_receber_colunas
         frmPes.p7ColunasLista = p7_Vencimento_receber_colunasLista
@@ -923,7 +924,7 @@ Module modPesquisa
         frmPes.p3Tabela = "`pagar`"
         ' This is the complement of PesquisarLanctoPagar: only payables with Simples = 'S' are
         ' listed.
-        frmPes.p4CriterioOpcional = "`Simples` = 'S'"
+        frmPes.p4CriterioOpcional = "`Simples` = 'S'" & IIf(pCriterioOpcional.Length > 0, " and " & pCriterioOpcional, "")
         frmPes.p5OrdemListagem = ""
         frmPes.p6Colunas = p6_lancamento_pagarSimples_colunas
         frmPes.p7ColunasLista = p7_lancamento_pagarSimples_colunasLista
@@ -942,7 +943,7 @@ Module modPesquisa
         ' A payment is listed only when both the Outros header and its VencimentosBaixa row are
         ' finalised and the entry is not Simples. With no GROUP BY, a payment appears once for
         ' each finalised VencimentosBaixa row that points to it.
-        frmPes.p4CriterioOpcional = "VencimentosBaixa.IdOutros=Outros.IdOutro and VencimentosBaixa.Finalizado = 'S' and Outros.Finalizado = 'S' and Outros.Simples = 'N'"
+        frmPes.p4CriterioOpcional = "VencimentosBaixa.IdOutros=Outros.IdOutro and VencimentosBaixa.Finalizado = 'S' and Outros.Finalizado = 'S' and Outros.Simples = 'N'" & IIf(pCriterioOpcional.Length > 0, " and " & pCriterioOpcional, "")
         frmPes.p5OrdemListagem = ""
         frmPes.p6Colunas = p6_Pagamento_colunas
         frmPes.p7ColunasLista = p7_Pagamento_colunasLista
@@ -960,7 +961,7 @@ Module modPesquisa
         frmPes.p3Tabela = "`Outras`, `Recebimentosbaixa`"
         ' Receipts follow the same rule with Outras and Recebimentosbaixa: a receipt appears once
         ' for each finalised Recebimentosbaixa row that points to it.
-        frmPes.p4CriterioOpcional = "Recebimentosbaixa.IdOutros=Outras.IdOutra and Recebimentosbaixa.Finalizado = 'S' and Outras.Finalizado = 'S' and Outras.Simples = 'N'"
+        frmPes.p4CriterioOpcional = "Recebimentosbaixa.IdOutros=Outras.IdOutra and Recebimentosbaixa.Finalizado = 'S' and Outras.Finalizado = 'S' and Outras.Simples = 'N'" & IIf(pCriterioOpcional.Length > 0, " and " & pCriterioOpcional, "")
         frmPes.p5OrdemListagem = ""
         frmPes.p6Colunas = p6_recebimento_colunas
         frmPes.p7ColunasLista = p7_recebimento_colunasLista

@@ -35,6 +35,8 @@ Public Class CentroCustoTests
             Clicar(f.btNovo)
             f.txtCodigo.Text = CStr(id) : Tecla(f.txtCodigo, Keys.Enter)
             Assert.Equal({"CC MANUTENCAO", "8.1"}, {f.txtDescricao.Text, f.txtConta.Text})
+            f.txtCodigo.Text = "abc" : Tecla(f.txtCodigo, Keys.Enter)
+            Assert.Equal("", f.txtCodigoPrincipal.Text)
             Clicar(f.btNovo)
             Tecla(f.txtCodigo, Keys.F3)
             Assert.Equal("`centro_custo`", Aberto(Of Apoio.UI.frmPesquisaSimples).p3Tabela)

@@ -167,4 +167,28 @@ Public Class PesquisaTests
         Assert.Equal("8.04.001", f.txtCodigoString.Text)
         FecharTudo()
     End Sub
+
+    <Fact>
+    Public Sub Pesquisas_de_lancamentos_e_baixas_aplicam_o_criterio_de_quem_chama()
+        Dim p = Entrar()
+        Executar("insert into pagar (NumeroDocumento, Simples) values ('PESQ-P', 'N'), ('PESQ-PS', 'S')")
+        Executar("insert into receber (NumeroDocumento, Simples) values ('PESQ-R', 'N'), ('PESQ-RS', 'S')")
+        Executar("insert into Vencimentos (IdLancamentos, Status, pago) select max(IdLancamento), 'Aprovado', 'N' from pagar")
+        Executar("insert into Recebimentos (IdLancamentos, pago) select max(IdLancamento), 'N' from receber")
+        Executar("insert into Outros (Finalizado, Simples) values ('S', 'N')")
+        Executar("insert into VencimentosBaixa (IdOutros, Finalizado) select max(IdOutro), 'S' from Outros")
+        Executar("insert into Outras (Finalizado, Simples) values ('S', 'N')")
+        Executar("insert into RecebimentosBaixa (IdOutros, Finalizado) select max(IdOutra), 'S' from Outras")
+        For Each pesquisar In New Action(Of Form, String, String)() {AddressOf PesquisarLanctoPagar, AddressOf PesquisarLanctoPagarSimples,
+                                                                  AddressOf PesquisarLanctoReceber, AddressOf PesquisarLanctoReceberSimples,
+                                                                  AddressOf PesquisarVencPagar, AddressOf PesquisarVencReceb,
+                                                                  AddressOf PesquisarPagto, AddressOf PesquisarReceb}
+            For Each criterio In {"", "1 = 0"}
+                pesquisar(p, "Localizar", criterio)
+                Assert.Equal(criterio = "", Linhas(Pesquisa()).Any)
+                Pesquisa().Dispose()
+            Next
+        Next
+        FecharTudo()
+    End Sub
 End Class

@@ -113,6 +113,11 @@ Public Class ReceberTests
             Clicar(f.BttSalvar)
             Clicar(f.BttSalvar)
             Assert.Equal("1 1", Valor("select concat_ws(' ', count(*), (select count(*) from Recebimentos where IdLancamentos = max(IdLancamento))) from receber where NumeroDocumento = 'REC-6'"))
+            ' Without automatic posting, an update leaves the accounting rows as they are.
+            Executar("update contabilidade set Complemento = 'MANUAL' where Tabela = 3 and IdTabela = @p0", f.txtCodigo.Text)
+            f.chkContabilAuto.Checked = False
+            Clicar(f.BttSalvar)
+            Assert.Equal(2L, Valor("select count(*) from contabilidade where Tabela = 3 and IdTabela = @p0 and Complemento = 'MANUAL'", f.txtCodigo.Text))
             Executar("update receber set Finalizado = 'S' where NumeroDocumento = 'REC-6'")
             f.LocalizarLanctoReceber(CDbl(f.txtCodigo.Text))
             Assert.Equal("Finalizado", f.LblStatus.Text)
@@ -167,10 +172,21 @@ Public Class ReceberTests
             Preencher(f, "REC-4", "10,00", "10,00")
             f.txtValorTotCusto.Text = "x" : f.txtValorTotVenc.Text = "x" : f.txtValorTotCentroCusto.Text = ""
             Clicar(f.BttSalvar)
-            Executar("ROLLBACK")
             Assert.StartsWith("Não foi possível completar: Mensagem N°: 13 (", Assert.Single(d.Mensagens))
+            ' An error in a check: nothing is saved.
+            Preencher(f, "REC-4", "10,00", "10,00")
+            f.lvItem.Items(0).Text = "x"
+            Clicar(f.BttSalvar)
+            Assert.StartsWith("Não foi possível completar: Mensagem N°: 13 (", d.Ultima)
+            Assert.Equal(0L, Valor("select count(*) from receber where NumeroDocumento = 'REC-4'"))
+            ' An error after the first writes of an update: they are undone.
+            Preencher(f, "REC-4", "10,00", "10,00")
+            Clicar(f.BttSalvar)
+            f.lvItemVenc.Items(0).SubItems(2).Text = "x"
+            Clicar(f.BttSalvar)
+            Assert.StartsWith("Não foi possível completar: Mensagem N°: 13 (", d.Ultima)
         End Using
-        Assert.Equal(0L, Valor("select count(*) from receber where NumeroDocumento = 'REC-4'"))
+        Assert.Equal(1L, Valor("select count(*) from Recebimentos where IdLancamentos = @p0", f.txtCodigo.Text))
         FecharTudo()
     End Sub
 
@@ -194,9 +210,20 @@ Public Class ReceberTests
             escolha.Start()
             Clicar(f.btSalvarArq)
             Assert.Equal("Arquivo anexado com sucesso.", d.Ultima)
+            ' A file chosen from the entry's own folder stays attached.
+            f.openFile.FileName = Path.GetFullPath(Path.Combine(pasta, "anexo-receber.txt"))
+            Clicar(f.btSalvarArq)
+            Assert.Equal({"Dados salvos com sucesso.", "Arquivo anexado com sucesso.", "Arquivo anexado com sucesso."}, d.Mensagens)
+            Assert.Equal("nf", File.ReadAllText(Path.Combine(pasta, "anexo-receber.txt")))
+            ' Several files chosen at once are all attached.
+            File.WriteAllText(arquivo & "2", "nf2")
+            File.WriteAllText(arquivo & "3", "nf3")
+            f.openFile.FileName = """" & arquivo & "2"" """ & arquivo & "3"""
+            Clicar(f.btSalvarArq)
+            Assert.Equal({"nf2", "nf3"}, {File.ReadAllText(Path.Combine(pasta, "anexo-receber.txt2")), File.ReadAllText(Path.Combine(pasta, "anexo-receber.txt3"))})
             f.lvArquivos.Items.Clear()
             Clicar(f.btPesquisaArq)
-            Assert.Equal("anexo-receber.txt", Path.GetFileName(f.lvArquivos.Items(0).Text.Replace("\", "/")))
+            Assert.Contains("anexo-receber.txt", f.lvArquivos.Items.Cast(Of ListViewItem).Select(Function(i) Path.GetFileName(i.Text.Replace("\", "/"))))
             Clicar(f.BttContabilizacao)
         End Using
         Dim c = Aberto(Of frmContabilizacao)()
@@ -210,6 +237,8 @@ Public Class ReceberTests
     Public Sub Valor_do_centro_de_custo_aceita_uma_so_virgula()
         Dim f = Abrir()
         Clicar(f.BttNovo)
+        f.txtCodigoStringCentroCusto.Text = "12 3" : Ambiente.Tecla(f.txtCodigoStringCentroCusto, Keys.Enter)
+        Assert.Equal("", f.txtCodigoCentroCusto.Text)
         f.txtValorCentroCusto.Text = "1,5"
         Dim tecla As New KeyPressEventArgs(","c)
         f.txtValorCentroCusto.GetType.GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.txtValorCentroCusto, {tecla})
