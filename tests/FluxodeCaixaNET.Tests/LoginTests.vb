@@ -13,6 +13,15 @@ Public Class LoginTests
         Assert.True(p.MenuManutencao.Available)
         Assert.True(CInt(Valor("select count(*) from selteza.rastreamento where descricao like 'Entrou%' and id_usuario = 1")) > 0)
         FecharTudo()
+        ' A stored version newer part by part (the program's 2.9 against 2.100) is not taken for an older one.
+        Dim versao = Valor("select valor from configuracoes where nome = 'sistema.versaoExecutavel'")
+        Dim exe = Reflection.Assembly.GetEntryAssembly.GetName.Version
+        Dim nova = exe.Major & "." & (exe.Minor + 1) & "0.0.0"
+        Executar("update configuracoes set valor = @p0 where nome = 'sistema.versaoExecutavel'", nova)
+        Entrar()
+        Assert.Equal(nova, Valor("select valor from configuracoes where nome = 'sistema.versaoExecutavel'"))
+        Executar("update configuracoes set valor = @p0 where nome = 'sistema.versaoExecutavel'", versao)
+        FecharTudo()
     End Sub
 
     <Fact>
