@@ -63,8 +63,8 @@ Public Class frmListFluxoCaixaRealizado
         Dim aguarde As New Apoio.UI.frmAguarde("Aguarde! Exportando...")
         aguarde.Show(Me)
 
-        fbd.ShowDialog(Me)
-        Dim caminho As String = fbd.SelectedPath
+        Dim caminho As String = ""
+        If fbd.ShowDialog(Me) = DialogResult.OK Then caminho = fbd.SelectedPath
         If caminho.Length <= 0 Then
             MsgBox("Selecione o local onde será salvo o arquivo antes de continuar.", MsgBoxStyle.Exclamation, "Atenção!")
             aguarde.Close()

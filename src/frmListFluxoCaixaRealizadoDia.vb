@@ -43,10 +43,8 @@ Public Class frmListFluxoCaixaRealizadoDia
         frmAguarde.Show(Me)
 
         Dim strDir As String = ""
-        ' The dialog's result is not checked. Only whether SelectedPath comes back empty decides
-        ' whether to go on.
-        fbd.ShowDialog(Me)
-        strDir = fbd.SelectedPath
+        ' The folder is taken only when the dialog answers OK, so a cancel leaves the path empty.
+        If fbd.ShowDialog(Me) = DialogResult.OK Then strDir = fbd.SelectedPath
 
         ' An empty path stops the export before anything in the database is changed.
         If Not strDir.Length > 0 Then
@@ -176,7 +174,7 @@ Public Class frmListFluxoCaixaRealizadoDia
 
             If iGravacaoSaldoInicial = 1 Then
                 ' Day 1 must be an INSERT so that the Saldo Inicial row exists before the UPDATEs
-                ' for the later days try to match it by description.
+                ' for the later days try to match it by description and idusuario.
                 strCmd = " INSERT INTO rel_fluxo_caixa_periodo_dia " &
                          "(Descricao, s" & Format(iGravacaoSaldoInicial, "00") & " , IdUsuario, DataInclusao) VALUES  "
                 strCmd += "('Saldo Inicial', "
@@ -186,7 +184,7 @@ Public Class frmListFluxoCaixaRealizadoDia
             Else
                 strCmd = "UPDATE rel_fluxo_caixa_periodo_dia set " &
                 "s" & Format(iGravacaoSaldoInicial, "00") & " = '" & SetDoubleMySql(dblSaldo) & "' " &
-                "where descricao = 'Saldo Inicial'"
+                "where descricao = 'Saldo Inicial' and idusuario = " & usuario.id
                 Executar(strCmd)
             End If
 
@@ -254,7 +252,7 @@ Public Class frmListFluxoCaixaRealizadoDia
 
                                 strCmd = "UPDATE rel_fluxo_caixa_periodo_dia set " &
                                 "s" & Format(iMesAtual, "00") & " = '" & SetDoubleMySql(dblSaldo) & "' " &
-                                "where descricao = 'Saldo Inicial'"
+                                "where descricao = 'Saldo Inicial' and idusuario = " & usuario.id
                                 Executar(strCmd)
 
                                 iMesAtual += 1
@@ -264,7 +262,7 @@ Public Class frmListFluxoCaixaRealizadoDia
                             ' loop, because the loop stops as soon as iMesAtual reaches that day.
                             strCmd = "UPDATE rel_fluxo_caixa_periodo_dia set " &
                             "s" & Mid(rst.Fields("CBData").Value, 1, 2) & " = '" & SetDoubleMySql(dblSaldo) & "' " &
-                            "where descricao = 'Saldo Inicial'"
+                            "where descricao = 'Saldo Inicial' and idusuario = " & usuario.id
                             Executar(strCmd)
                     End If
 
@@ -320,6 +318,7 @@ Public Class frmListFluxoCaixaRealizadoDia
                 ' With no movement in the month, nothing is exported. Because both queries use the
                 ' same filters, the pre-fill loop also wrote no Saldo Inicial row in this case.
                 MsgBox("Sem registros para exportar.", MsgBoxStyle.Information, "Atenção")
+                rst.Close()
                 frmAguarde.Close()
                 Exit Sub
             End If
@@ -913,129 +912,129 @@ Public Class frmListFluxoCaixaRealizadoDia
                 ' the per-day values captured in the loop, not read from the table.
                 ultimaLinha += 1
                 oWS.Cells("A" & ultimaLinha).Value = "Saldo Final"
-                ' Only a positive closing balance is written. A zero or negative value leaves the
-                ' cell empty, but the number format is still applied.
-                If dblDiaAtual01 > 0 Then
+                ' Any non-zero closing balance is written, a negative one too. A zero value (or a
+                ' day without movement) leaves the cell empty, but the number format is still applied.
+                If dblDiaAtual01 <> 0 Then
                     oWS.Cells("B" & ultimaLinha).Value = dblDiaAtual01
                 End If
                 oWS.Cells("B" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual02 > 0 Then
+                If dblDiaAtual02 <> 0 Then
                     oWS.Cells("C" & ultimaLinha).Value = dblDiaAtual02
                 End If
                 oWS.Cells("C" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual03 > 0 Then
+                If dblDiaAtual03 <> 0 Then
                     oWS.Cells("D" & ultimaLinha).Value = dblDiaAtual03
                 End If
                 oWS.Cells("D" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual04 > 0 Then
+                If dblDiaAtual04 <> 0 Then
                     oWS.Cells("E" & ultimaLinha).Value = dblDiaAtual04
                 End If
                 oWS.Cells("E" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual05 > 0 Then
+                If dblDiaAtual05 <> 0 Then
                     oWS.Cells("F" & ultimaLinha).Value = dblDiaAtual05
                 End If
                 oWS.Cells("F" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual06 > 0 Then
+                If dblDiaAtual06 <> 0 Then
                     oWS.Cells("G" & ultimaLinha).Value = dblDiaAtual06
                 End If
                 oWS.Cells("G" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual07 > 0 Then
+                If dblDiaAtual07 <> 0 Then
                     oWS.Cells("H" & ultimaLinha).Value = dblDiaAtual07
                 End If
                 oWS.Cells("H" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual08 > 0 Then
+                If dblDiaAtual08 <> 0 Then
                     oWS.Cells("I" & ultimaLinha).Value = dblDiaAtual08
                 End If
                 oWS.Cells("I" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual09 > 0 Then
+                If dblDiaAtual09 <> 0 Then
                     oWS.Cells("J" & ultimaLinha).Value = dblDiaAtual09
                 End If
                 oWS.Cells("J" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual10 > 0 Then
+                If dblDiaAtual10 <> 0 Then
                     oWS.Cells("K" & ultimaLinha).Value = dblDiaAtual10
                 End If
                 oWS.Cells("K" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual11 > 0 Then
+                If dblDiaAtual11 <> 0 Then
                     oWS.Cells("L" & ultimaLinha).Value = dblDiaAtual11
                 End If
                 oWS.Cells("L" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual12 > 0 Then
+                If dblDiaAtual12 <> 0 Then
                     oWS.Cells("M" & ultimaLinha).Value = dblDiaAtual12
                 End If
                 oWS.Cells("M" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual13 > 0 Then
+                If dblDiaAtual13 <> 0 Then
                     oWS.Cells("N" & ultimaLinha).Value = dblDiaAtual13
                 End If
                 oWS.Cells("N" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual14 > 0 Then
+                If dblDiaAtual14 <> 0 Then
                     oWS.Cells("O" & ultimaLinha).Value = dblDiaAtual14
                 End If
                 oWS.Cells("O" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual15 > 0 Then
+                If dblDiaAtual15 <> 0 Then
                     oWS.Cells("P" & ultimaLinha).Value = dblDiaAtual15
                 End If
                 oWS.Cells("P" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual16 > 0 Then
+                If dblDiaAtual16 <> 0 Then
                     oWS.Cells("Q" & ultimaLinha).Value = dblDiaAtual16
                 End If
                 oWS.Cells("Q" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual17 > 0 Then
+                If dblDiaAtual17 <> 0 Then
                     oWS.Cells("R" & ultimaLinha).Value = dblDiaAtual17
                 End If
                 oWS.Cells("R" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual18 > 0 Then
+                If dblDiaAtual18 <> 0 Then
                     oWS.Cells("S" & ultimaLinha).Value = dblDiaAtual18
                 End If
                 oWS.Cells("S" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual19 > 0 Then
+                If dblDiaAtual19 <> 0 Then
                     oWS.Cells("T" & ultimaLinha).Value = dblDiaAtual19
                 End If
                 oWS.Cells("T" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual20 > 0 Then
+                If dblDiaAtual20 <> 0 Then
                     oWS.Cells("U" & ultimaLinha).Value = dblDiaAtual20
                 End If
                 oWS.Cells("U" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual21 > 0 Then
+                If dblDiaAtual21 <> 0 Then
                     oWS.Cells("V" & ultimaLinha).Value = dblDiaAtual21
                 End If
                 oWS.Cells("V" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual22 > 0 Then
+                If dblDiaAtual22 <> 0 Then
                     oWS.Cells("W" & ultimaLinha).Value = dblDiaAtual22
                 End If
                 oWS.Cells("W" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual23 > 0 Then
+                If dblDiaAtual23 <> 0 Then
                     oWS.Cells("X" & ultimaLinha).Value = dblDiaAtual23
                 End If
                 oWS.Cells("X" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual24 > 0 Then
+                If dblDiaAtual24 <> 0 Then
                     oWS.Cells("Y" & ultimaLinha).Value = dblDiaAtual24
                 End If
                 oWS.Cells("Y" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual25 > 0 Then
+                If dblDiaAtual25 <> 0 Then
                     oWS.Cells("Z" & ultimaLinha).Value = dblDiaAtual25
                 End If
                 oWS.Cells("Z" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual26 > 0 Then
+                If dblDiaAtual26 <> 0 Then
                     oWS.Cells("AA" & ultimaLinha).Value = dblDiaAtual26
                 End If
                 oWS.Cells("AA" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual27 > 0 Then
+                If dblDiaAtual27 <> 0 Then
                     oWS.Cells("AB" & ultimaLinha).Value = dblDiaAtual27
                 End If
                 oWS.Cells("AB" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual28 > 0 Then
+                If dblDiaAtual28 <> 0 Then
                     oWS.Cells("AC" & ultimaLinha).Value = dblDiaAtual28
                 End If
                 oWS.Cells("AC" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual29 > 0 Then
+                If dblDiaAtual29 <> 0 Then
                     oWS.Cells("AD" & ultimaLinha).Value = dblDiaAtual29
                 End If
                 oWS.Cells("AD" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual30 > 0 Then
+                If dblDiaAtual30 <> 0 Then
                     oWS.Cells("AE" & ultimaLinha).Value = dblDiaAtual30
                 End If
                 oWS.Cells("AE" & ultimaLinha).Style.NumberFormat = "#,##0.00"
-                If dblDiaAtual31 > 0 Then
+                If dblDiaAtual31 <> 0 Then
                     oWS.Cells("AF" & ultimaLinha).Value = dblDiaAtual31
                 End If
                 oWS.Cells("AF" & ultimaLinha).Style.NumberFormat = "#,##0.00"
@@ -1053,6 +1052,7 @@ Public Class frmListFluxoCaixaRealizadoDia
 
             End If
         End If
+        rst.Close()
 
 
 

@@ -31,10 +31,9 @@ Public Class frmListFluxoOrcadoDia
 
         Dim caminho As String = ""
 
-        ' The dialog's result is not checked. Only an empty SelectedPath stops the export.
-        fbd.ShowDialog(Me)
-
-        caminho = fbd.SelectedPath
+        ' The folder is taken only when the dialog answers OK. A cancel leaves the path empty,
+        ' which stops the export.
+        If fbd.ShowDialog(Me) = DialogResult.OK Then caminho = fbd.SelectedPath
 
         ' Every early exit has to close the wait window that was opened above it.
         If caminho.Length <= 0 Then
@@ -154,8 +153,8 @@ Public Class frmListFluxoOrcadoDia
 
                 classMySQL.Executar(sql, True, True, 0)
             Else
-                ' These updates match the 'Saldo Inicial' row by its description only.
-                sql = "UPDATE rel_fluxo_caixa_periodo_dia set s" & Format(x, "00") & " = '" & SetDoubleMySql(saldoAnterior) & "' where descricao = 'Saldo Inicial'"
+                ' These updates match this user's 'Saldo Inicial' row by its description and idusuario.
+                sql = "UPDATE rel_fluxo_caixa_periodo_dia set s" & Format(x, "00") & " = '" & SetDoubleMySql(saldoAnterior) & "' where descricao = 'Saldo Inicial' and idusuario = " & usuario.id
 
                 classMySQL.Executar(sql, True, True, 0)
             End If
@@ -184,7 +183,7 @@ Public Class frmListFluxoOrcadoDia
                     ' Quebra por dia
                     If diaA <> Mid(rs.Fields("Data").Value, 1, 2) And diaA <> 0 Then
                             While diaR <> Mid(rs.Fields("Data").Value, 1, 2)
-                                sql = "UPDATE rel_fluxo_caixa_periodo_dia set s" & Format(diaR, "00") & " = '" & SetDoubleMySql(saldoAnterior) & "' where descricao = 'Saldo Inicial'"
+                                sql = "UPDATE rel_fluxo_caixa_periodo_dia set s" & Format(diaR, "00") & " = '" & SetDoubleMySql(saldoAnterior) & "' where descricao = 'Saldo Inicial' and idusuario = " & usuario.id
 
                                 classMySQL.Executar(sql, True, True, 0)
 
@@ -193,7 +192,7 @@ Public Class frmListFluxoOrcadoDia
 
                             ' The column name is built from the record's day text, so that text
                             ' must be the two-digit day that matches columns s01 to s31.
-                            sql = "UPDATE rel_fluxo_caixa_periodo_dia set s" & Mid(rs.Fields("Data").Value, 1, 2) & " = '" & SetDoubleMySql(saldoAnterior) & "' where descricao = 'Saldo Inicial'"
+                            sql = "UPDATE rel_fluxo_caixa_periodo_dia set s" & Mid(rs.Fields("Data").Value, 1, 2) & " = '" & SetDoubleMySql(saldoAnterior) & "' where descricao = 'Saldo Inicial' and idusuario = " & usuario.id
                             classMySQL.Executar(sql, True, True, 0)
                     End If
 
@@ -239,6 +238,7 @@ Public Class frmListFluxoOrcadoDia
                 ' With no entries in the month, nothing goes into the report table beyond the
                 ' earlier delete, and no file is written.
                 MsgBox("Sem registros para exportar.", MsgBoxStyle.Information, "Atenção")
+                rs.Close()
                 aguarde.Close()
                 Exit Sub
             End If
@@ -897,191 +897,191 @@ Public Class frmListFluxoOrcadoDia
                 qtdVariable += 1
                 arquivo.Worksheets(0).Cells("A" & qtdVariable).Value = "Saldo Final"
 
-                ' A day's closing balance is written only when it is greater than zero. Zero,
-                ' negative and days without entries leave the cell blank, but the number format is
-                ' still applied.
-                If saldoDia01 > 0 Then
+                ' A day's closing balance is written whenever it is not zero, so an overdrawn day
+                ' shows its negative balance. Zero and days without entries leave the cell blank,
+                ' but the number format is still applied.
+                If saldoDia01 <> 0 Then
                     arquivo.Worksheets(0).Cells("B" & qtdVariable).Value = saldoDia01
                 End If
 
                 arquivo.Worksheets(0).Cells("B" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia02 > 0 Then
+                If saldoDia02 <> 0 Then
                     arquivo.Worksheets(0).Cells("C" & qtdVariable).Value = saldoDia02
                 End If
 
                 arquivo.Worksheets(0).Cells("C" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia03 > 0 Then
+                If saldoDia03 <> 0 Then
                     arquivo.Worksheets(0).Cells("D" & qtdVariable).Value = saldoDia03
                 End If
 
                 arquivo.Worksheets(0).Cells("D" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia04 > 0 Then
+                If saldoDia04 <> 0 Then
                     arquivo.Worksheets(0).Cells("E" & qtdVariable).Value = saldoDia04
                 End If
 
                 arquivo.Worksheets(0).Cells("E" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia05 > 0 Then
+                If saldoDia05 <> 0 Then
                     arquivo.Worksheets(0).Cells("F" & qtdVariable).Value = saldoDia05
                 End If
 
                 arquivo.Worksheets(0).Cells("F" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia06 > 0 Then
+                If saldoDia06 <> 0 Then
                     arquivo.Worksheets(0).Cells("G" & qtdVariable).Value = saldoDia06
                 End If
 
                 arquivo.Worksheets(0).Cells("G" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia07 > 0 Then
+                If saldoDia07 <> 0 Then
                     arquivo.Worksheets(0).Cells("H" & qtdVariable).Value = saldoDia07
                 End If
 
                 arquivo.Worksheets(0).Cells("H" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia08 > 0 Then
+                If saldoDia08 <> 0 Then
                     arquivo.Worksheets(0).Cells("I" & qtdVariable).Value = saldoDia08
                 End If
 
                 arquivo.Worksheets(0).Cells("I" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia09 > 0 Then
+                If saldoDia09 <> 0 Then
                     arquivo.Worksheets(0).Cells("J" & qtdVariable).Value = saldoDia09
                 End If
 
                 arquivo.Worksheets(0).Cells("J" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia10 > 0 Then
+                If saldoDia10 <> 0 Then
                     arquivo.Worksheets(0).Cells("K" & qtdVariable).Value = saldoDia10
                 End If
 
                 arquivo.Worksheets(0).Cells("K" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia11 > 0 Then
+                If saldoDia11 <> 0 Then
                     arquivo.Worksheets(0).Cells("L" & qtdVariable).Value = saldoDia11
                 End If
 
                 arquivo.Worksheets(0).Cells("L" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia12 > 0 Then
+                If saldoDia12 <> 0 Then
                     arquivo.Worksheets(0).Cells("M" & qtdVariable).Value = saldoDia12
                 End If
 
                 arquivo.Worksheets(0).Cells("M" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
 
-                If saldoDia13 > 0 Then
+                If saldoDia13 <> 0 Then
                     arquivo.Worksheets(0).Cells("N" & qtdVariable).Value = saldoDia13
                 End If
 
                 arquivo.Worksheets(0).Cells("N" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia14 > 0 Then
+                If saldoDia14 <> 0 Then
                     arquivo.Worksheets(0).Cells("O" & qtdVariable).Value = saldoDia14
                 End If
 
                 arquivo.Worksheets(0).Cells("O" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia15 > 0 Then
+                If saldoDia15 <> 0 Then
                     arquivo.Worksheets(0).Cells("P" & qtdVariable).Value = saldoDia15
                 End If
 
                 arquivo.Worksheets(0).Cells("P" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia16 > 0 Then
+                If saldoDia16 <> 0 Then
                     arquivo.Worksheets(0).Cells("Q" & qtdVariable).Value = saldoDia16
                 End If
 
                 arquivo.Worksheets(0).Cells("Q" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia17 > 0 Then
+                If saldoDia17 <> 0 Then
                     arquivo.Worksheets(0).Cells("R" & qtdVariable).Value = saldoDia17
                 End If
 
                 arquivo.Worksheets(0).Cells("R" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia18 > 0 Then
+                If saldoDia18 <> 0 Then
                     arquivo.Worksheets(0).Cells("S" & qtdVariable).Value = saldoDia18
                 End If
 
                 arquivo.Worksheets(0).Cells("S" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia19 > 0 Then
+                If saldoDia19 <> 0 Then
                     arquivo.Worksheets(0).Cells("T" & qtdVariable).Value = saldoDia19
                 End If
 
                 arquivo.Worksheets(0).Cells("T" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia20 > 0 Then
+                If saldoDia20 <> 0 Then
                     arquivo.Worksheets(0).Cells("U" & qtdVariable).Value = saldoDia20
                 End If
 
                 arquivo.Worksheets(0).Cells("U" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia21 > 0 Then
+                If saldoDia21 <> 0 Then
                     arquivo.Worksheets(0).Cells("V" & qtdVariable).Value = saldoDia21
                 End If
 
                 arquivo.Worksheets(0).Cells("V" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia22 > 0 Then
+                If saldoDia22 <> 0 Then
                     arquivo.Worksheets(0).Cells("W" & qtdVariable).Value = saldoDia22
                 End If
 
                 arquivo.Worksheets(0).Cells("W" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia23 > 0 Then
+                If saldoDia23 <> 0 Then
                     arquivo.Worksheets(0).Cells("X" & qtdVariable).Value = saldoDia23
                 End If
 
                 arquivo.Worksheets(0).Cells("X" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia24 > 0 Then
+                If saldoDia24 <> 0 Then
                     arquivo.Worksheets(0).Cells("Y" & qtdVariable).Value = saldoDia24
                 End If
 
                 arquivo.Worksheets(0).Cells("Y" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia25 > 0 Then
+                If saldoDia25 <> 0 Then
                     arquivo.Worksheets(0).Cells("Z" & qtdVariable).Value = saldoDia25
                 End If
 
                 arquivo.Worksheets(0).Cells("Z" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia26 > 0 Then
+                If saldoDia26 <> 0 Then
                     arquivo.Worksheets(0).Cells("AA" & qtdVariable).Value = saldoDia26
                 End If
 
                 arquivo.Worksheets(0).Cells("AA" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia27 > 0 Then
+                If saldoDia27 <> 0 Then
                     arquivo.Worksheets(0).Cells("AB" & qtdVariable).Value = saldoDia27
                 End If
 
                 arquivo.Worksheets(0).Cells("AB" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia28 > 0 Then
+                If saldoDia28 <> 0 Then
                     arquivo.Worksheets(0).Cells("AC" & qtdVariable).Value = saldoDia28
                 End If
 
                 arquivo.Worksheets(0).Cells("AC" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia29 > 0 Then
+                If saldoDia29 <> 0 Then
                     arquivo.Worksheets(0).Cells("AD" & qtdVariable).Value = saldoDia29
                 End If
 
                 arquivo.Worksheets(0).Cells("AD" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia30 > 0 Then
+                If saldoDia30 <> 0 Then
                     arquivo.Worksheets(0).Cells("AE" & qtdVariable).Value = saldoDia30
                 End If
 
                 arquivo.Worksheets(0).Cells("AE" & qtdVariable).Style.NumberFormat = "#,##0.00"
 
-                If saldoDia31 > 0 Then
+                If saldoDia31 <> 0 Then
                     arquivo.Worksheets(0).Cells("AF" & qtdVariable).Value = saldoDia31
                 End If
 
@@ -1101,6 +1101,7 @@ Public Class frmListFluxoOrcadoDia
                 End Try
             End If
         End If
+        rs.Close()
 
         aguarde.Close()
     End Sub

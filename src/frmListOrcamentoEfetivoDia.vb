@@ -39,10 +39,9 @@ Public Class frmListOrcamentoEfetivoDia
     aguarde.Show(Me)
 
     Dim sArquivo As String = ""
-    ' Only the length of SelectedPath decides whether to go on. An empty path stops here, before
-    ' any table is cleared or written.
-    fbd.ShowDialog(Me)
-    sArquivo = fbd.SelectedPath
+    ' The folder is taken only when the dialog answers OK. A cancel or an empty path stops here,
+    ' before any table is cleared or written.
+    If fbd.ShowDialog(Me) = DialogResult.OK Then sArquivo = fbd.SelectedPath
     If Not sArquivo.Length > 0 Then
       MsgBox("Selecione o local onde será salvo o arquivo antes de continuar.", vbExclamation, "Atenção!")
       aguarde.Close()
@@ -201,9 +200,9 @@ Public Class frmListOrcamentoEfetivoDia
           sAux = sAux & classPrincipal.usuario.id & ", NOW()) "
           classMySQL.Executar(sAux, True, True, 0)
         Else
-          ' Looks the row up by its description text. Cost-centre rows are written as "code -
-          ' description" and so never equal 'Saldo Inicial'.
-          sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Format(x, "00") & "_P = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial'"
+          ' Looks this user's row up by its description text and idusuario. Cost-centre rows are
+          ' written as "code - description" and so never equal 'Saldo Inicial'.
+          sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Format(x, "00") & "_P = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial' and idusuario = " & classPrincipal.usuario.id
           classMySQL.Executar(sAux, True, True, 0)
         End If
       Next x
@@ -228,13 +227,13 @@ Public Class frmListOrcamentoEfetivoDia
                 ' numDiaAux would already be past it and this loop would never meet its stop
                 ' condition.
                 Do Until (numDiaAux = Mid(rs.Fields("Data").Value, 1, 2))
-                  sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Format(numDiaAux, "00") & "_P = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial'"
+                  sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Format(numDiaAux, "00") & "_P = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial' and idusuario = " & classPrincipal.usuario.id
                   classMySQL.Executar(sAux, True, True, 0)
                   numDiaAux = numDiaAux + 1
                 Loop
                 ' Also writes the new day's own Saldo Inicial column with the balance before any
                 ' of that day's entries are applied. In the example above this is s07_P.
-                sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Mid(rs.Fields("Data").Value, 1, 2) & "_P = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial'"
+                sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Mid(rs.Fields("Data").Value, 1, 2) & "_P = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial' and idusuario = " & classPrincipal.usuario.id
                 classMySQL.Executar(sAux, True, True, 0)
             End If
 
@@ -279,6 +278,7 @@ Public Class frmListOrcamentoEfetivoDia
           ' With no planned entries the export stops here, before any realized data is read and
           ' before any file is written.
           MsgBox("Sem registros PREVISTO para exportar.", vbInformation + vbOKOnly, "Atenção")
+          rs.Close()
           aguarde.Close()
           Exit Sub
         End If
@@ -354,7 +354,7 @@ Public Class frmListOrcamentoEfetivoDia
       ' Seeds s01_E to sNN_E with the opening balance. This pass never inserts the 'Saldo Inicial'
       ' row; it relies on the row inserted by the planned pass.
       For x As Integer = 1 To numDiaFinal
-        sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Format(x, "00") & "_E = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial'"
+        sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Format(x, "00") & "_E = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial' and idusuario = " & classPrincipal.usuario.id
         classMySQL.Executar(sAux, True, True, 0)
       Next x
 
@@ -399,13 +399,13 @@ Public Class frmListOrcamentoEfetivoDia
                 ' when numDiaAux climbs to the new day, so rows must arrive in ascending CBData
                 ' order.
                 Do Until (numDiaAux = Mid(rs.Fields("CBData").Value, 1, 2))
-                  sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Format(numDiaAux, "00") & "_E = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial'"
+                  sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Format(numDiaAux, "00") & "_E = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial' and idusuario = " & classPrincipal.usuario.id
                   classMySQL.Executar(sAux, True, True, 0)
                   numDiaAux = numDiaAux + 1
                 Loop
                 ' Writes the new day's realized Saldo Inicial column with the balance before that
                 ' day's movements.
-                sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Mid(rs.Fields("CBData").Value, 1, 2) & "_E = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial'"
+                sAux = "UPDATE rel_orcamento_efetivo_dia set s" & Mid(rs.Fields("CBData").Value, 1, 2) & "_E = '" & classPrincipal.SetDoubleMySql(dblSaldoInicial) & "' where descricao = 'Saldo Inicial' and idusuario = " & classPrincipal.usuario.id
                 classMySQL.Executar(sAux, True, True, 0)
             End If
 
@@ -441,6 +441,7 @@ Public Class frmListOrcamentoEfetivoDia
           ' The export also stops when the month has no realized movements. The planned rows
           ' already written stay in the table until this user's next export clears them.
           MsgBox("Sem registros REALIZADO para exportar.", vbInformation + vbOKOnly, "Atenção")
+          rs.Close()
           aguarde.Close()
           Exit Sub
         End If
@@ -1352,132 +1353,132 @@ Public Class frmListOrcamentoEfetivoDia
           ' last entry row that set it.
           pLinAux += 1
           pXL.Worksheets(0).Cells("A" & pLinAux).Value = "Saldo Final"
-          ' A balance is written only when it is above zero. A day with no entries, or with a zero
-          ' or negative closing balance, leaves the cell empty, although the number format is
-          ' still applied.
-          If pRealizadoDia01 > 0.00 Then pXL.Worksheets(0).Cells("B" & pLinAux).Value = pRealizadoDia01
+          ' A balance is written whenever it is not zero, a negative one too. A day with no
+          ' entries, or with a zero closing balance, leaves the cell empty, although the number
+          ' format is still applied.
+          If pRealizadoDia01 <> 0.00 Then pXL.Worksheets(0).Cells("B" & pLinAux).Value = pRealizadoDia01
           pXL.Worksheets(0).Cells("B" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia01 > 0.00 Then pXL.Worksheets(0).Cells("C" & pLinAux).Value = rrDia01
+          If rrDia01 <> 0.00 Then pXL.Worksheets(0).Cells("C" & pLinAux).Value = rrDia01
           pXL.Worksheets(0).Cells("C" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia02 > 0.00 Then pXL.Worksheets(0).Cells("D" & pLinAux).Value = pRealizadoDia02
+          If pRealizadoDia02 <> 0.00 Then pXL.Worksheets(0).Cells("D" & pLinAux).Value = pRealizadoDia02
           pXL.Worksheets(0).Cells("D" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia02 > 0.00 Then pXL.Worksheets(0).Cells("E" & pLinAux).Value = rrDia02
+          If rrDia02 <> 0.00 Then pXL.Worksheets(0).Cells("E" & pLinAux).Value = rrDia02
           pXL.Worksheets(0).Cells("E" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia03 > 0.00 Then pXL.Worksheets(0).Cells("F" & pLinAux).Value = pRealizadoDia03
+          If pRealizadoDia03 <> 0.00 Then pXL.Worksheets(0).Cells("F" & pLinAux).Value = pRealizadoDia03
           pXL.Worksheets(0).Cells("F" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia03 > 0.00 Then pXL.Worksheets(0).Cells("G" & pLinAux).Value = rrDia03
+          If rrDia03 <> 0.00 Then pXL.Worksheets(0).Cells("G" & pLinAux).Value = rrDia03
           pXL.Worksheets(0).Cells("G" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia04 > 0.00 Then pXL.Worksheets(0).Cells("H" & pLinAux).Value = pRealizadoDia04
+          If pRealizadoDia04 <> 0.00 Then pXL.Worksheets(0).Cells("H" & pLinAux).Value = pRealizadoDia04
           pXL.Worksheets(0).Cells("H" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia04 > 0.00 Then pXL.Worksheets(0).Cells("I" & pLinAux).Value = rrDia04
+          If rrDia04 <> 0.00 Then pXL.Worksheets(0).Cells("I" & pLinAux).Value = rrDia04
           pXL.Worksheets(0).Cells("I" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia05 > 0.00 Then pXL.Worksheets(0).Cells("J" & pLinAux).Value = pRealizadoDia05
+          If pRealizadoDia05 <> 0.00 Then pXL.Worksheets(0).Cells("J" & pLinAux).Value = pRealizadoDia05
           pXL.Worksheets(0).Cells("J" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia05 > 0.00 Then pXL.Worksheets(0).Cells("K" & pLinAux).Value = rrDia05
+          If rrDia05 <> 0.00 Then pXL.Worksheets(0).Cells("K" & pLinAux).Value = rrDia05
           pXL.Worksheets(0).Cells("K" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia06 > 0.00 Then pXL.Worksheets(0).Cells("L" & pLinAux).Value = pRealizadoDia06
+          If pRealizadoDia06 <> 0.00 Then pXL.Worksheets(0).Cells("L" & pLinAux).Value = pRealizadoDia06
           pXL.Worksheets(0).Cells("L" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia06 > 0.00 Then pXL.Worksheets(0).Cells("M" & pLinAux).Value = rrDia06
+          If rrDia06 <> 0.00 Then pXL.Worksheets(0).Cells("M" & pLinAux).Value = rrDia06
           pXL.Worksheets(0).Cells("M" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia07 > 0.00 Then pXL.Worksheets(0).Cells("N" & pLinAux).Value = pRealizadoDia07
+          If pRealizadoDia07 <> 0.00 Then pXL.Worksheets(0).Cells("N" & pLinAux).Value = pRealizadoDia07
           pXL.Worksheets(0).Cells("N" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia07 > 0.00 Then pXL.Worksheets(0).Cells("O" & pLinAux).Value = rrDia07
+          If rrDia07 <> 0.00 Then pXL.Worksheets(0).Cells("O" & pLinAux).Value = rrDia07
           pXL.Worksheets(0).Cells("O" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia08 > 0.00 Then pXL.Worksheets(0).Cells("P" & pLinAux).Value = pRealizadoDia08
+          If pRealizadoDia08 <> 0.00 Then pXL.Worksheets(0).Cells("P" & pLinAux).Value = pRealizadoDia08
           pXL.Worksheets(0).Cells("P" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia08 > 0.00 Then pXL.Worksheets(0).Cells("Q" & pLinAux).Value = rrDia08
+          If rrDia08 <> 0.00 Then pXL.Worksheets(0).Cells("Q" & pLinAux).Value = rrDia08
           pXL.Worksheets(0).Cells("Q" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia09 > 0.00 Then pXL.Worksheets(0).Cells("R" & pLinAux).Value = pRealizadoDia09
+          If pRealizadoDia09 <> 0.00 Then pXL.Worksheets(0).Cells("R" & pLinAux).Value = pRealizadoDia09
           pXL.Worksheets(0).Cells("R" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia09 > 0.00 Then pXL.Worksheets(0).Cells("S" & pLinAux).Value = rrDia09
+          If rrDia09 <> 0.00 Then pXL.Worksheets(0).Cells("S" & pLinAux).Value = rrDia09
           pXL.Worksheets(0).Cells("S" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia10 > 0.00 Then pXL.Worksheets(0).Cells("T" & pLinAux).Value = pRealizadoDia10
+          If pRealizadoDia10 <> 0.00 Then pXL.Worksheets(0).Cells("T" & pLinAux).Value = pRealizadoDia10
           pXL.Worksheets(0).Cells("T" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia10 > 0.00 Then pXL.Worksheets(0).Cells("U" & pLinAux).Value = rrDia10
+          If rrDia10 <> 0.00 Then pXL.Worksheets(0).Cells("U" & pLinAux).Value = rrDia10
           pXL.Worksheets(0).Cells("U" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia11 > 0.00 Then pXL.Worksheets(0).Cells("V" & pLinAux).Value = pRealizadoDia11
+          If pRealizadoDia11 <> 0.00 Then pXL.Worksheets(0).Cells("V" & pLinAux).Value = pRealizadoDia11
           pXL.Worksheets(0).Cells("V" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia11 > 0.00 Then pXL.Worksheets(0).Cells("W" & pLinAux).Value = rrDia11
+          If rrDia11 <> 0.00 Then pXL.Worksheets(0).Cells("W" & pLinAux).Value = rrDia11
           pXL.Worksheets(0).Cells("W" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia12 > 0.00 Then pXL.Worksheets(0).Cells("X" & pLinAux).Value = pRealizadoDia12
+          If pRealizadoDia12 <> 0.00 Then pXL.Worksheets(0).Cells("X" & pLinAux).Value = pRealizadoDia12
           pXL.Worksheets(0).Cells("X" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia12 > 0.00 Then pXL.Worksheets(0).Cells("Y" & pLinAux).Value = rrDia12
+          If rrDia12 <> 0.00 Then pXL.Worksheets(0).Cells("Y" & pLinAux).Value = rrDia12
           pXL.Worksheets(0).Cells("Y" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia13 > 0.00 Then pXL.Worksheets(0).Cells("Z" & pLinAux).Value = pRealizadoDia13
+          If pRealizadoDia13 <> 0.00 Then pXL.Worksheets(0).Cells("Z" & pLinAux).Value = pRealizadoDia13
           pXL.Worksheets(0).Cells("Z" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia13 > 0.00 Then pXL.Worksheets(0).Cells("AA" & pLinAux).Value = rrDia13
+          If rrDia13 <> 0.00 Then pXL.Worksheets(0).Cells("AA" & pLinAux).Value = rrDia13
           pXL.Worksheets(0).Cells("AA" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia14 > 0.00 Then pXL.Worksheets(0).Cells("AB" & pLinAux).Value = pRealizadoDia14
+          If pRealizadoDia14 <> 0.00 Then pXL.Worksheets(0).Cells("AB" & pLinAux).Value = pRealizadoDia14
           pXL.Worksheets(0).Cells("AB" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia14 > 0.00 Then pXL.Worksheets(0).Cells("AC" & pLinAux).Value = rrDia14
+          If rrDia14 <> 0.00 Then pXL.Worksheets(0).Cells("AC" & pLinAux).Value = rrDia14
           pXL.Worksheets(0).Cells("AC" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia15 > 0.00 Then pXL.Worksheets(0).Cells("AD" & pLinAux).Value = pRealizadoDia15
+          If pRealizadoDia15 <> 0.00 Then pXL.Worksheets(0).Cells("AD" & pLinAux).Value = pRealizadoDia15
           pXL.Worksheets(0).Cells("AD" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia15 > 0.00 Then pXL.Worksheets(0).Cells("AE" & pLinAux).Value = rrDia15
+          If rrDia15 <> 0.00 Then pXL.Worksheets(0).Cells("AE" & pLinAux).Value = rrDia15
           pXL.Worksheets(0).Cells("AE" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia16 > 0.00 Then pXL.Worksheets(0).Cells("AF" & pLinAux).Value = pRealizadoDia16
+          If pRealizadoDia16 <> 0.00 Then pXL.Worksheets(0).Cells("AF" & pLinAux).Value = pRealizadoDia16
           pXL.Worksheets(0).Cells("AF" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia16 > 0.00 Then pXL.Worksheets(0).Cells("AG" & pLinAux).Value = rrDia16
+          If rrDia16 <> 0.00 Then pXL.Worksheets(0).Cells("AG" & pLinAux).Value = rrDia16
           pXL.Worksheets(0).Cells("AG" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia17 > 0.00 Then pXL.Worksheets(0).Cells("AH" & pLinAux).Value = pRealizadoDia17
+          If pRealizadoDia17 <> 0.00 Then pXL.Worksheets(0).Cells("AH" & pLinAux).Value = pRealizadoDia17
           pXL.Worksheets(0).Cells("AH" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia17 > 0.00 Then pXL.Worksheets(0).Cells("AI" & pLinAux).Value = rrDia17
+          If rrDia17 <> 0.00 Then pXL.Worksheets(0).Cells("AI" & pLinAux).Value = rrDia17
           pXL.Worksheets(0).Cells("AI" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia18 > 0.00 Then pXL.Worksheets(0).Cells("AJ" & pLinAux).Value = pRealizadoDia18
+          If pRealizadoDia18 <> 0.00 Then pXL.Worksheets(0).Cells("AJ" & pLinAux).Value = pRealizadoDia18
           pXL.Worksheets(0).Cells("AJ" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia18 > 0.00 Then pXL.Worksheets(0).Cells("AK" & pLinAux).Value = rrDia18
+          If rrDia18 <> 0.00 Then pXL.Worksheets(0).Cells("AK" & pLinAux).Value = rrDia18
           pXL.Worksheets(0).Cells("AK" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia19 > 0.00 Then pXL.Worksheets(0).Cells("AL" & pLinAux).Value = pRealizadoDia19
+          If pRealizadoDia19 <> 0.00 Then pXL.Worksheets(0).Cells("AL" & pLinAux).Value = pRealizadoDia19
           pXL.Worksheets(0).Cells("AL" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia19 > 0.00 Then pXL.Worksheets(0).Cells("AM" & pLinAux).Value = rrDia19
+          If rrDia19 <> 0.00 Then pXL.Worksheets(0).Cells("AM" & pLinAux).Value = rrDia19
           pXL.Worksheets(0).Cells("AM" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia20 > 0.00 Then pXL.Worksheets(0).Cells("AN" & pLinAux).Value = pRealizadoDia20
+          If pRealizadoDia20 <> 0.00 Then pXL.Worksheets(0).Cells("AN" & pLinAux).Value = pRealizadoDia20
           pXL.Worksheets(0).Cells("AN" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia20 > 0.00 Then pXL.Worksheets(0).Cells("AO" & pLinAux).Value = rrDia20
+          If rrDia20 <> 0.00 Then pXL.Worksheets(0).Cells("AO" & pLinAux).Value = rrDia20
           pXL.Worksheets(0).Cells("AO" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia21 > 0.00 Then pXL.Worksheets(0).Cells("AP" & pLinAux).Value = pRealizadoDia21
+          If pRealizadoDia21 <> 0.00 Then pXL.Worksheets(0).Cells("AP" & pLinAux).Value = pRealizadoDia21
           pXL.Worksheets(0).Cells("AP" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia21 > 0.00 Then pXL.Worksheets(0).Cells("AQ" & pLinAux).Value = rrDia21
+          If rrDia21 <> 0.00 Then pXL.Worksheets(0).Cells("AQ" & pLinAux).Value = rrDia21
           pXL.Worksheets(0).Cells("AQ" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia22 > 0.00 Then pXL.Worksheets(0).Cells("AR" & pLinAux).Value = pRealizadoDia22
+          If pRealizadoDia22 <> 0.00 Then pXL.Worksheets(0).Cells("AR" & pLinAux).Value = pRealizadoDia22
           pXL.Worksheets(0).Cells("AR" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia22 > 0.00 Then pXL.Worksheets(0).Cells("AS" & pLinAux).Value = rrDia22
+          If rrDia22 <> 0.00 Then pXL.Worksheets(0).Cells("AS" & pLinAux).Value = rrDia22
           pXL.Worksheets(0).Cells("AS" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia23 > 0.00 Then pXL.Worksheets(0).Cells("AT" & pLinAux).Value = pRealizadoDia23
+          If pRealizadoDia23 <> 0.00 Then pXL.Worksheets(0).Cells("AT" & pLinAux).Value = pRealizadoDia23
           pXL.Worksheets(0).Cells("AT" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia23 > 0.00 Then pXL.Worksheets(0).Cells("AU" & pLinAux).Value = rrDia23
+          If rrDia23 <> 0.00 Then pXL.Worksheets(0).Cells("AU" & pLinAux).Value = rrDia23
           pXL.Worksheets(0).Cells("AU" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia24 > 0.00 Then pXL.Worksheets(0).Cells("AV" & pLinAux).Value = pRealizadoDia24
+          If pRealizadoDia24 <> 0.00 Then pXL.Worksheets(0).Cells("AV" & pLinAux).Value = pRealizadoDia24
           pXL.Worksheets(0).Cells("AV" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia24 > 0.00 Then pXL.Worksheets(0).Cells("AW" & pLinAux).Value = rrDia24
+          If rrDia24 <> 0.00 Then pXL.Worksheets(0).Cells("AW" & pLinAux).Value = rrDia24
           pXL.Worksheets(0).Cells("AW" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia25 > 0.00 Then pXL.Worksheets(0).Cells("AX" & pLinAux).Value = pRealizadoDia25
+          If pRealizadoDia25 <> 0.00 Then pXL.Worksheets(0).Cells("AX" & pLinAux).Value = pRealizadoDia25
           pXL.Worksheets(0).Cells("AX" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia25 > 0.00 Then pXL.Worksheets(0).Cells("AY" & pLinAux).Value = rrDia25
+          If rrDia25 <> 0.00 Then pXL.Worksheets(0).Cells("AY" & pLinAux).Value = rrDia25
           pXL.Worksheets(0).Cells("AY" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia26 > 0.00 Then pXL.Worksheets(0).Cells("AZ" & pLinAux).Value = pRealizadoDia26
+          If pRealizadoDia26 <> 0.00 Then pXL.Worksheets(0).Cells("AZ" & pLinAux).Value = pRealizadoDia26
           pXL.Worksheets(0).Cells("AZ" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia26 > 0.00 Then pXL.Worksheets(0).Cells("BA" & pLinAux).Value = rrDia26
+          If rrDia26 <> 0.00 Then pXL.Worksheets(0).Cells("BA" & pLinAux).Value = rrDia26
           pXL.Worksheets(0).Cells("BA" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia27 > 0.00 Then pXL.Worksheets(0).Cells("BB" & pLinAux).Value = pRealizadoDia27
+          If pRealizadoDia27 <> 0.00 Then pXL.Worksheets(0).Cells("BB" & pLinAux).Value = pRealizadoDia27
           pXL.Worksheets(0).Cells("BB" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia27 > 0.00 Then pXL.Worksheets(0).Cells("BC" & pLinAux).Value = rrDia27
+          If rrDia27 <> 0.00 Then pXL.Worksheets(0).Cells("BC" & pLinAux).Value = rrDia27
           pXL.Worksheets(0).Cells("BC" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia28 > 0.00 Then pXL.Worksheets(0).Cells("BD" & pLinAux).Value = pRealizadoDia28
+          If pRealizadoDia28 <> 0.00 Then pXL.Worksheets(0).Cells("BD" & pLinAux).Value = pRealizadoDia28
           pXL.Worksheets(0).Cells("BD" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia28 > 0.00 Then pXL.Worksheets(0).Cells("BE" & pLinAux).Value = rrDia28
+          If rrDia28 <> 0.00 Then pXL.Worksheets(0).Cells("BE" & pLinAux).Value = rrDia28
           pXL.Worksheets(0).Cells("BE" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia29 > 0.00 Then pXL.Worksheets(0).Cells("BF" & pLinAux).Value = pRealizadoDia29
+          If pRealizadoDia29 <> 0.00 Then pXL.Worksheets(0).Cells("BF" & pLinAux).Value = pRealizadoDia29
           pXL.Worksheets(0).Cells("BF" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia29 > 0.00 Then pXL.Worksheets(0).Cells("BG" & pLinAux).Value = rrDia29
+          If rrDia29 <> 0.00 Then pXL.Worksheets(0).Cells("BG" & pLinAux).Value = rrDia29
           pXL.Worksheets(0).Cells("BG" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia30 > 0.00 Then pXL.Worksheets(0).Cells("BH" & pLinAux).Value = pRealizadoDia30
+          If pRealizadoDia30 <> 0.00 Then pXL.Worksheets(0).Cells("BH" & pLinAux).Value = pRealizadoDia30
           pXL.Worksheets(0).Cells("BH" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia30 > 0.00 Then pXL.Worksheets(0).Cells("BI" & pLinAux).Value = rrDia30
+          If rrDia30 <> 0.00 Then pXL.Worksheets(0).Cells("BI" & pLinAux).Value = rrDia30
           pXL.Worksheets(0).Cells("BI" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If pRealizadoDia31 > 0.00 Then pXL.Worksheets(0).Cells("BJ" & pLinAux).Value = pRealizadoDia31
+          If pRealizadoDia31 <> 0.00 Then pXL.Worksheets(0).Cells("BJ" & pLinAux).Value = pRealizadoDia31
           pXL.Worksheets(0).Cells("BJ" & pLinAux).Style.NumberFormat = "#,##0.00"
-          If rrDia31 > 0.00 Then pXL.Worksheets(0).Cells("BK" & pLinAux).Value = rrDia31
+          If rrDia31 <> 0.00 Then pXL.Worksheets(0).Cells("BK" & pLinAux).Value = rrDia31
           pXL.Worksheets(0).Cells("BK" & pLinAux).Style.NumberFormat = "#,##0.00"
 
           pLinAux += 2
@@ -1492,6 +1493,7 @@ Public Class frmListOrcamentoEfetivoDia
           End Try
         End If
       End If
+      rs.Close()
 
       ' Closes the wait form on every path that reaches the end of the method. That includes a
       ' read-back with no rows, in which case no file is written and no message is shown.

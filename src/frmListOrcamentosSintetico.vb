@@ -79,6 +79,10 @@ Public Class frmListOrcamentosSintetico
                 Exit Sub
             End If
             rs.Close()
+        Else
+            ' A failed query stops here, so this user's rows of an earlier run are not shown.
+            f1.Close()
+            Exit Sub
         End If
         ' Ordering by id replays the insertion order, which follows the source ORDER BY Data.
         strSql = "select * from rel_orcamento_sintetico where idusuario = " & usuario.id & " order by id "
@@ -119,10 +123,9 @@ Public Class frmListOrcamentosSintetico
         f1.Show(Me)
         Dim local As String = ""
 
-        fbd.ShowDialog(Me)
-        local = fbd.SelectedPath
+        If fbd.ShowDialog(Me) = DialogResult.OK Then local = fbd.SelectedPath
 
-        ' An empty path stops the export before any query or table change.
+        ' A cancelled dialog or an empty path stops the export before any query or table change.
         If Not local.Length > 0 Then
             MsgBox("Selecione o local onde será salvo o arquivo antes de continuar.", MsgBoxStyle.Exclamation, "Atenção!")
             f1.Close()
@@ -176,6 +179,10 @@ Public Class frmListOrcamentosSintetico
                 Exit Sub
             End If
             rs.Close()
+        Else
+            ' A failed query stops here, so this user's rows of an earlier run are not shown.
+            f1.Close()
+            Exit Sub
         End If
 
         strSql = "select * from rel_orcamento_sintetico where idusuario = " & usuario.id & "" & ""

@@ -49,11 +49,11 @@ Public Class BancoTests
         Dim f = Aberto(Of frmListFluxoCaixaRealizadoDia)()
         f.dtpInicial.Value = mes
         f.fbd.SelectedPath = Path.GetTempPath
-        ' Under Mono the folder dialog is a CommonDialog+DialogForm; cancelling it keeps SelectedPath.
+        ' Under Mono the folder dialog is a CommonDialog+DialogForm; answering it with OK keeps SelectedPath.
         Using d As New Dialogos, t As New Timer With {.Interval = 40}
             AddHandler t.Tick, Sub()
                                    For Each fm In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Visible AndAlso x.GetType.Name = "DialogForm").ToList
-                                       fm.DialogResult = DialogResult.Cancel
+                                       fm.DialogResult = DialogResult.OK
                                    Next
                                End Sub
             t.Start()

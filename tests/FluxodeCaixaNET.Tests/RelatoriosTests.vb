@@ -36,10 +36,15 @@ Public Class RelatoriosTests
             Dim outro = Valor("select max(" & If(rc, "IdOutra) from Outras", "IdOutro) from Outros"))
             Executar("insert into " & If(rc, "RecebimentosBaixa", "VencimentosBaixa") & " (IdOutros, IdLancamentos) values (@p0, @p1)", outro, lanc)
         Next
-        ' Forecast: +400 (A) on the 3rd, -50 (B) on the 4th, -150 (B) and +100 (A) on the 10th, -30 (A) on the 20th.
+        ' Forecast: +400 (A) on the 3rd, -50 (B) on the 4th, -150 (B) and +100 (A) on the 10th, -30 (A) on the 20th;
+        ' -80 (B) on 07/06/2001, a month of its own with no opening balance, so that day ends overdrawn.
         Executar("insert into Orcamento (Valor, CentroCusto, DescricaoCC, Data, Tipo) values (400, '8.91.001', 'REL VENDAS', '2003-03-03', 'E'), " &
                  "(50, '8.91.002', 'REL ALUGUEL', '2003-03-04', 'S'), (150, '8.91.002', 'REL ALUGUEL', '2003-03-10', 'S'), " &
-                 "(100, '8.91.001', 'REL VENDAS', '2003-03-10', 'E'), (30, '8.91.001', 'REL VENDAS', '2003-03-20', 'S')")
+                 "(100, '8.91.001', 'REL VENDAS', '2003-03-10', 'E'), (30, '8.91.001', 'REL VENDAS', '2003-03-20', 'S'), " &
+                 "(80, '8.91.002', 'REL ALUGUEL', '2001-06-07', 'S')")
+        ' Another user's report rows, which no export of this user may change.
+        Executar("insert into rel_fluxo_caixa_periodo_dia (Descricao, s02, IdUsuario) values ('Saldo Inicial', 7, 999)")
+        Executar("insert into rel_orcamento_efetivo_dia (Descricao, s02_P, s02_E, IdUsuario) values ('Saldo Inicial', 7, 7, 999)")
         pronto = True
     End Sub
 
@@ -68,7 +73,8 @@ Public Class RelatoriosTests
         Return Aberto(Of T)()
     End Function
 
-    ''' <summary>Exports into a new folder; the one file there, named as the screen names it, is returned.</summary>
+    ''' <summary>Exports into a new folder; the one file there, named as the screen names it, is returned. The other
+    ''' user's rows keep their values.</summary>
     Private Shared Function Exportado(fbd As FolderBrowserDialog, bt As ToolStripItem, nome As String) As String
         Dim pasta = NovaPasta()
         Using d As New Dialogos
@@ -77,6 +83,7 @@ Public Class RelatoriosTests
             Assert.StartsWith(nome & "_", Path.GetFileName(arquivo))
             Assert.Matches("_\d{8}_\d{6}\.xlsx$", arquivo)
             Assert.Equal("Arquivo " & pasta & "\" & Path.GetFileName(arquivo) & " exportado com sucesso.", d.Ultima)
+            Assert.Equal("7.00 7.00 7.00", Valor("select concat(f.s02, ' ', e.s02_P, ' ', e.s02_E) from rel_fluxo_caixa_periodo_dia f, rel_orcamento_efetivo_dia e where f.IdUsuario = 999 and e.IdUsuario = 999"))
             Return arquivo
         End Using
     End Function
@@ -103,6 +110,8 @@ Public Class RelatoriosTests
                 "8.91.001 - REL VENDAS|D", 400.0, "8.91.002 - REL ALUGUEL|E", -50.0, "8.91.002 - REL ALUGUEL|K", -150.0,
                 "8.91.001 - REL VENDAS|K", 100.0, "8.91.001 - REL VENDAS|U", -30.0,
                 "Saldo Final|D", 1400.0, "Saldo Final|E", 1350.0, "Saldo Final|K", 1300.0, "Saldo Final|U", 1270.0)
+        f.dtpInicial.Value = #6/1/2001#
+        Confere(Ler(Exportado(f.fbd, f.btExportar, "relFluxoOrcadoDia_062001_" & UCase(classPrincipal.strNomeEmpresa))), "Saldo Final|H", -80.0)
         FecharTudo()
     End Sub
 
