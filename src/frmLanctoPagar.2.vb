@@ -67,8 +67,10 @@ Partial Public Class frmLanctoPagar
 
         If classMySQL.Consultar(sSQL, rst, False) Then
             If rst.RecordCount > 0 Then
+                rst.Close()
                 Return False
             Else
+                rst.Close()
                 Return True
             End If
         Else
@@ -190,8 +192,8 @@ Partial Public Class frmLanctoPagar
         Dim rs_teste As New Recordset
 
         ' The day must have a row in bloquear: no row means the period is closed, and bloqueado =
-        ' "S" means it is blocked. If the query itself fails, neither message appears and the save
-        ' goes on.
+        ' "S" means it is blocked. If the query itself fails, its error has been shown and nothing
+        ' is saved.
         sSQL = "select * from bloquear "
         sSQL = sSQL + " where Dia = " & dtpDataLancamento.Value.Day
         sSQL = sSQL + " and Mes = " & dtpDataLancamento.Value.Month
@@ -201,22 +203,28 @@ Partial Public Class frmLanctoPagar
             If rs_teste.RecordCount > 0 Then
                 If Trim(rs_teste.Fields("bloqueado").Value.ToString) = "S" Then
                     MsgBox("Esse período está bloqueado.", MsgBoxStyle.Exclamation, "Atenção")
+                    rs_teste.Close()
                     Exit Sub
                 End If
             Else
                 MsgBox("Esse período está fechado.", MsgBoxStyle.Exclamation, "Atenção")
+                rs_teste.Close()
                 Exit Sub
             End If
+        Else
+            Exit Sub
         End If
 
         rs_teste.Close()
-        Call SalvarLancamento()
+        ' An error raised by a check above is reported below, and nothing is saved.
+        If Err.Number = 0 Then Call SalvarLancamento()
 
         ' Any error raised since On Error Resume Next, in the checks or the save, is reported here
-        ' as a failure.
+        ' as a failure, and what the save wrote after its START TRANSACTION is undone.
         If Err.Number Then
             msg_tst = "Não foi possível completar: " & "Mensagem N°" & ": " & Err.Number & " (" & Err.Description & ")"
             MsgBox(msg_tst, MsgBoxStyle.Critical, "Erro")
+            classMySQL.Executar("ROLLBACK", True, True, 0)
         Else
             MsgBox("Dados salvos com sucesso.", MsgBoxStyle.Information, "Salvo.")
         End If
@@ -323,11 +331,14 @@ Partial Public Class frmLanctoPagar
         If classMySQL.Consultar(sSQL, rst, True) Then
             If rst.RecordCount <= 0 Then
                 sSQL = "INSERT INTO pagar (NumeroDocumento, TipoDocumento, DataLancamento, Fornecedor, Descricao, IdDesp, DataEmissao, "
-                sSQL += " Tipo, Contrato, Complemento, ValorDocumento, IdUsuario, DataInclusao) VALUES "
+                sSQL += " Tipo, Contrato, Complemento, ValorDocumento, serie, chave, cfop, icms, descicms, difaliquota, valordif, IdUsuario, DataInclusao) VALUES "
                 ' Only the first three characters of the document-type text are stored.
                 sSQL += "('" & EscaparSQL(Trim(txtNumeroDocumento.Text)) & "', '" & EscaparSQL(Mid(cbTipoDocumento.Text, 1, 3)) & "', '" & Format(dtpDataLancamento.Value, "yyyy-MM-dd HH:mm:ss") & "', "
                 sSQL += "'" & EscaparSQL(Trim(txtCodigoFornecedor.Text)) & "', '" & EscaparSQL(txtDescricaoHistorico.Text) & "', 0, '" & Format(dtpDataEmissao.Value, "yyyy-MM-dd HH:mm:ss") & "', "
                 sSQL += " 1, '" & EscaparSQL(Trim(txtNumeroContrato.Text)) & "', '" & EscaparSQL(Trim(txtComplementoHistorico.Text)) & "', " & "'" & classPrincipal.SetDoubleMySql(CDbl(txtValorTotCusto.Text)) & "',"
+                sSQL += "'" & EscaparSQL(Trim(txtserie.Text)) & "', '" & EscaparSQL(Trim(txtchave.Text)) & "', '" & EscaparSQL(Trim(txtcfop.Text)) & "', "
+                sSQL += "'" & classPrincipal.SetDoubleMySql(CDbl(txticms.Text)) & "', '" & classPrincipal.SetDoubleMySql(CDbl(txtdescicms.Text)) & "', "
+                sSQL += "'" & classPrincipal.SetDoubleMySql(CDbl(txtDifAliq.Text)) & "', '" & classPrincipal.SetDoubleMySql(CDbl(txtValorDif.Text)) & "',"
                 sSQL += CStr(classPrincipal.usuario.id) & ", NOW())"
 
                 classMySQL.Executar(sSQL, True, True, 0)
@@ -343,8 +354,8 @@ Partial Public Class frmLanctoPagar
 
                 If lvItemCentroCusto.Items.Count > 0 Then
                     SalvarCentroCusto()
-                    ' On insert, accounting entries are written only when the checkbox is ticked;
-                    ' on update they are always written.
+                    ' Accounting entries are written only when the checkbox is ticked, on insert
+                    ' and on update alike.
                     If chkContabilAuto.Checked Then SalvarContabil_CC()
                 End If
 
@@ -379,7 +390,7 @@ Partial Public Class frmLanctoPagar
 
                 If lvItemCentroCusto.Items.Count > 0 Then
                     SalvarCentroCusto()
-                    SalvarContabil_CC()
+                    If chkContabilAuto.Checked Then SalvarContabil_CC()
                 End If
 
             End If

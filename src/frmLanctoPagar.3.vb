@@ -159,12 +159,12 @@ Partial Public Class frmLanctoPagar
         Executar(SQL, True, True, 0)
 
         'inclusão dos centros de custos na contabilidade
-        idContaPar = 0
-        ContaImpressao = ""
-        Descricao = ""
-
         For i As Integer = 0 To lvItemCentroCusto.Items.Count - 1
 
+            ' A centre that is not found posts with no account, not with the previous line's.
+            idContaPar = 0
+            ContaImpressao = ""
+            Descricao = ""
             SQL = "Select * from centro_custo where id = " & NumeroSQL(lvItemCentroCusto.Items(i).SubItems(0).Text) & ""
             If Consultar(SQL, Rst, True) Then
                 If Rst.RecordCount > 0 Then

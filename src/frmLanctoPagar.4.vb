@@ -118,18 +118,25 @@ Partial Public Class frmLanctoPagar
 
             Dim openOK = openFile.ShowDialog
             If openOK <> DialogResult.OK Then Exit Sub
-            'Trate para caso o arquivo já exista; delete antes da cópia
-            If System.IO.File.Exists(strCaminho & "\" & openFile.SafeFileName) Then
-                If MsgBox("Já existe um arquivo (" & openFile.SafeFileName & ") na pasta! Deseja exclui-lo?", 36, "Confirmação de exclusão") = 6 Then
-                    System.IO.File.Delete(strCaminho & "\" & openFile.SafeFileName)
-                Else
-                    Exit Sub
-                End If
-            End If
+            ' Every chosen file is copied. One chosen from the entry's own folder is already
+            ' attached and stays as it is.
+            For Each arquivo As String In openFile.FileNames
+                Dim nome As String = IO.Path.GetFileName(arquivo)
+                If IO.Path.GetFullPath(arquivo) = IO.Path.GetFullPath(IO.Path.Combine(strCaminho, nome)) Then Continue For
 
-            If openOK = DialogResult.OK Then
-                Call System.IO.File.Copy(openFile.FileName, strCaminho & "\" & openFile.SafeFileName)
-            End If
+                'Trate para caso o arquivo já exista; delete antes da cópia
+                If System.IO.File.Exists(strCaminho & "\" & nome) Then
+                    If MsgBox("Já existe um arquivo (" & nome & ") na pasta! Deseja exclui-lo?", 36, "Confirmação de exclusão") = 6 Then
+                        System.IO.File.Delete(strCaminho & "\" & nome)
+                    Else
+                        Exit Sub
+                    End If
+                End If
+
+                If openOK = DialogResult.OK Then
+                    Call System.IO.File.Copy(arquivo, strCaminho & "\" & nome)
+                End If
+            Next
 
             ' Relists the folder so the copied file appears.
             ProcuraArquivos()
@@ -335,7 +342,7 @@ Partial Public Class frmLanctoPagar
                     ' after it.
                     pos_string = pos_string + 2
                 Else
-                    If Asc(Trim(Mid(Conta, n, 1))) >= 48 And Asc(Trim(Mid(Conta, n, 1))) <= 57 Then
+                    If Asc(Mid(Conta, n, 1)) >= 48 And Asc(Mid(Conta, n, 1)) <= 57 Then
                         Cont = Cont & Mid(Conta, n, 1)
                         pos_string = pos_string + 1
                     Else

@@ -159,11 +159,12 @@ Partial Public Class frmLanctoPagar
 
             classMySQL.Executar("START TRANSACTION", True, True, 0)
 
-            If classMySQL.Executar("Delete from `pagar` where IdLancamento = @p0 AND Simples = 'N'", True, True, 0, id) Then
-                classMySQL.Executar("Delete from `Vencimentos` where IdLancamentos = @p0", True, True, 0, id)
-                classMySQL.Executar("Delete from `pagarvalor` where IdLancamento = @p0", True, True, 0, id)
-                classMySQL.Executar("Delete from `pagarcentrocusto` where IdLancamento = @p0", True, True, 0, id)
-                classMySQL.Executar("Delete from `contabilidade` where IdTabela = @p0 And Tabela = 1", True, True, 0, id)
+            ' If any delete fails, the transaction is rolled back and nothing is deleted.
+            If classMySQL.Executar("Delete from `pagar` where IdLancamento = @p0 AND Simples = 'N'", True, True, 0, id) _
+                AndAlso classMySQL.Executar("Delete from `Vencimentos` where IdLancamentos = @p0", True, True, 0, id) _
+                AndAlso classMySQL.Executar("Delete from `pagarvalor` where IdLancamento = @p0", True, True, 0, id) _
+                AndAlso classMySQL.Executar("Delete from `pagarcentrocusto` where IdLancamento = @p0", True, True, 0, id) _
+                AndAlso classMySQL.Executar("Delete from `contabilidade` where IdTabela = @p0 And Tabela = 1", True, True, 0, id) Then
                 classMySQL.Executar("COMMIT", True, True, 0)
                 MsgBox("Registros Excluidos com sucesso.", MsgBoxStyle.Information)
                 BttNovo.PerformClick()

@@ -8,7 +8,7 @@ Partial Public Class frmLanctoPagar
 
     ''' <summary>
     ''' Looks up an active supplier by id and shows its code, name and ledger account; if the query
-    ''' fails or finds no active row, the code and name boxes stay blank.
+    ''' fails or finds no active row, the code, name and account boxes stay blank.
     ''' </summary>
     Public Sub LocalizarFavorecido(ByVal id As Double)
 
@@ -19,10 +19,11 @@ Partial Public Class frmLanctoPagar
                 ".fornecedor where id=" & id & " and ativo = 1"
         Dim rs As New ADODB.Recordset
 
-        ' Clearing first keeps a previous supplier's code and name from staying on screen after a
-        ' failed or empty lookup.
+        ' Clearing first keeps a previous supplier's code, name and account from staying on screen
+        ' after a failed or empty lookup.
         txtCodigoFornecedor.Text = ""
         txtDescricaoFornecedor.Text = ""
+        txtContaContabil.Text = ""
 
         If classMySQL.Consultar(strSQL, rs, True) Then
             If rs.RecordCount > 0 Then
@@ -36,6 +37,7 @@ Partial Public Class frmLanctoPagar
 
             End If
         End If
+        rs.Close()
 
     End Sub
 

@@ -110,10 +110,11 @@ Public Class LanctoPagarTests
         Assert.Equal("1.000,00", f.txtValorTotCusto.Text)
         Assert.Equal("1.000,00", f.txtValorTotVenc.Text)
         Assert.Equal("1.000,00", f.txtValorTotCentroCusto.Text)
+        f.txtserie.Text = "1" : f.txtchave.Text = "CH-1001" : f.txtcfop.Text = "5102" : f.txticms.Text = "18,00"
         Salvar(f)
         Dim id = CInt(f.txtCodigoPrincipal.Text)
-        Assert.Equal("NF-1001|001|" & idFornecedor & "|CT-77|PAPEL A4|1000.00|1",
-                     Valor("select concat_ws('|', NumeroDocumento, TipoDocumento, Fornecedor, Contrato, Complemento, ValorDocumento, Tipo) from pagar where IdLancamento = @p0", id))
+        Assert.Equal("NF-1001|001|" & idFornecedor & "|CT-77|PAPEL A4|1000.00|1|1|CH-1001|5102|18.00",
+                     Valor("select concat_ws('|', NumeroDocumento, TipoDocumento, Fornecedor, Contrato, Complemento, ValorDocumento, Tipo, serie, chave, cfop, icms) from pagar where IdLancamento = @p0", id))
         Assert.Equal("1 VALOR DO DOCUMENTO + 1000.00", Valor("select group_concat(concat_ws(' ', IdChave, Custo, Sinal, Valor)) from pagarvalor where IdLancamento = @p0", id))
         Assert.Equal(Format(Today.AddDays(30), "yyyy-MM-dd") & " NF-1001 1000.00", Valor("select group_concat(concat_ws(' ', date(DataVencimento), Documento, ValorPagar)) from Vencimentos where IdLancamentos = @p0", id))
         Assert.Equal(idCentro & " 9.77.901 1000.00", Valor("select group_concat(concat_ws(' ', IdCentroCusto, Codigo, ValorCentroCusto)) from pagarcentrocusto where IdLancamento = @p0", id))
@@ -161,6 +162,20 @@ Public Class LanctoPagarTests
         Assert.Equal("PAPEL A3", Valor("select Complemento from pagar where IdLancamento = @p0", id))
         Assert.Equal("600.00 400.00", Valor("select group_concat(ValorPagar order by DataVencimento separator ' ') from Vencimentos where IdLancamentos = @p0", id))
         Assert.Equal("C 2.01.901 1000.00; D 1.01.901 1000.00", Contabil(id))
+        ' A centre no longer registered posts with no account; without automatic posting nothing is posted.
+        f.lvItemCentroCusto.Items.Add("99999").SubItems.AddRange({"9.99.999", "SUMIDO", "0,00"})
+        Salvar(f)
+        Assert.Equal("C 2.01.901 1000.00; D 1.01.901 1000.00; D  0.00", Contabil(id))
+        f.chkContabilAuto.Checked = False
+        Salvar(f)
+        Assert.Equal(0L, Valor("select count(*) from contabilidade where Tabela = 1 and IdTabela = @p0", id))
+        ' An error after the first writes of the update: they are undone.
+        f.lvItemVenc.Items(0).SubItems(2).Text = "x"
+        Using d As New Dialogos
+            Clicar(f.BttSalvar)
+            Assert.StartsWith("Não foi possível completar: Mensagem N°: 13 (", Assert.Single(d.Mensagens))
+        End Using
+        Assert.Equal(2L, Valor("select count(*) from Vencimentos where IdLancamentos = @p0", id))
         FecharTudo()
     End Sub
 
@@ -202,7 +217,12 @@ Public Class LanctoPagarTests
             f.dtpDataLancamento.Value = New Date(Today.Year + 1, 1, 15)
             Clicar(f.BttSalvar)
             Assert.Equal("Esse período está bloqueado.", d.Ultima)
-            Assert.Equal(5, d.Mensagens.Count)
+            ' An error in a check: nothing is saved.
+            f.dtpDataLancamento.Value = Today
+            f.lvItemCentroCusto.Items(0).SubItems(3).Text = "x" : f.txtValorTotCentroCusto.Text = ""
+            Clicar(f.BttSalvar)
+            Assert.StartsWith("Não foi possível completar: Mensagem N°: 13 (", d.Ultima)
+            Assert.Equal(6, d.Mensagens.Count)
         End Using
         Assert.Equal(0, CInt(Valor("select count(*) from pagar where NumeroDocumento = 'NF-1005'")))
         FecharTudo()
@@ -254,10 +274,18 @@ Public Class LanctoPagarTests
             t.Start()
             Clicar(f.btSalvarArq)
             Assert.Equal({"Arquivo anexado com sucesso."}, d.Mensagens)
+            ' The same file chosen from the entry's own folder stays attached; several files chosen at once are all copied.
+            f.openFile.FileName = Path.Combine(pasta, "nota-pagar.txt")
+            Clicar(f.btSalvarArq)
+            File.WriteAllText(arquivo & "2", "NF-1007-2")
+            File.WriteAllText(arquivo & "3", "NF-1007-3")
+            f.openFile.FileName = """" & arquivo & "2"" """ & arquivo & "3"""
+            Clicar(f.btSalvarArq)
+            Assert.Equal({"Arquivo anexado com sucesso.", "Arquivo anexado com sucesso.", "Arquivo anexado com sucesso."}, d.Mensagens)
         End Using
-        Assert.Equal("NF-1007", File.ReadAllText(Path.Combine(pasta, "nota-pagar.txt")))
+        Assert.Equal({"NF-1007", "NF-1007-2", "NF-1007-3"}, {"nota-pagar.txt", "nota-pagar.txt2", "nota-pagar.txt3"}.Select(Function(a) File.ReadAllText(Path.Combine(pasta, a))))
         f.LocalizarLanctoPagar(CDbl(f.txtCodigo.Text))
-        Assert.Equal({"nota-pagar.txt"}, f.lvArquivos.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        Assert.Equal({"nota-pagar.txt", "nota-pagar.txt2", "nota-pagar.txt3"}, f.lvArquivos.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(t) t))
         FecharTudo()
         Directory.Delete(pasta, True)
         If Not Directory.EnumerateFileSystemEntries(arq).Any Then Directory.Delete(arq)
@@ -278,6 +306,8 @@ Public Class LanctoPagarTests
     <Fact>
     Public Sub Valor_do_centro_de_custo_aceita_a_virgula_mesmo_com_o_vencimento_em_0_00()
         Dim f = Abrir()
+        f.txtCodigoStringCentroCusto.Text = "12 3" : Ambiente.Tecla(f.txtCodigoStringCentroCusto, Keys.Enter)
+        Assert.Equal("", f.txtCodigoCentroCusto.Text)
         f.txtValorVenc.Text = "0,00"
         f.txtValorCentroCusto.Text = "15"
         Dim tecla As New KeyPressEventArgs(","c)
