@@ -35,7 +35,7 @@ Partial Public Class frmLanctoPagar
         BttSalvar.Enabled = classPrincipal.usuario.perfil_menus <> IdConsulta
 
         Me.txtcfop.Text = ""
-        ' The tax boxes get back their zero value, which the UPDATE of the next Salvar converts.
+        ' The tax boxes get back their zero value, which the next Salvar converts.
         Me.txticms.Text = "0,00"
         Me.txtdescicms.Text = "0,00"
         Me.txtDifAliq.Text = "0,00"
