@@ -67,7 +67,7 @@ Partial Public Class frmLanctoPagar
         Dim objArquivos() As System.IO.FileInfo
         Dim objPasta As IO.DirectoryInfo
 
-        For Each o In lvArquivos.Items
+        For Each o In lvArquivos.Items.Cast(Of ListViewItem).ToArray
             o.Remove()
         Next
         ' Each entry's attachments live in a folder named after its code, so entry 15 uses

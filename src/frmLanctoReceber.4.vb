@@ -25,7 +25,7 @@ Partial Public Class frmLanctoReceber
     Private Sub AdicionarArquivo(ByVal diretorio As String)
         Dim arq As Object
 
-        For Each arq In lvArquivos.Items
+        For Each arq In lvArquivos.Items.Cast(Of ListViewItem).ToArray
             arq.Remove()
         Next
 

@@ -221,9 +221,9 @@ Public Class ReceberTests
             f.openFile.FileName = """" & arquivo & "2"" """ & arquivo & "3"""
             Clicar(f.btSalvarArq)
             Assert.Equal({"nf2", "nf3"}, {File.ReadAllText(Path.Combine(pasta, "anexo-receber.txt2")), File.ReadAllText(Path.Combine(pasta, "anexo-receber.txt3"))})
-            f.lvArquivos.Items.Clear()
             Clicar(f.btPesquisaArq)
-            Assert.Contains("anexo-receber.txt", f.lvArquivos.Items.Cast(Of ListViewItem).Select(Function(i) Path.GetFileName(i.Text.Replace("\", "/"))))
+            Assert.Equal({"anexo-receber.txt", "anexo-receber.txt2", "anexo-receber.txt3"},
+                         f.lvArquivos.Items.Cast(Of ListViewItem).Select(Function(i) Path.GetFileName(i.Text.Replace("\", "/"))).OrderBy(Function(n) n))
             Clicar(f.BttContabilizacao)
         End Using
         Dim c = Aberto(Of frmContabilizacao)()
