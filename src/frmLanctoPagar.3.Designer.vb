@@ -1,4 +1,0 @@
-Partial Class frmLanctoPagar
-    Inherits System.Windows.Forms.Form
-
-End Class
