@@ -126,7 +126,7 @@ Partial Public Class frmLanctoPagar
 
                 'Trate para caso o arquivo já exista; delete antes da cópia
                 If System.IO.File.Exists(strCaminho & "\" & nome) Then
-                    If MsgBox("Já existe um arquivo (" & nome & ") na pasta! Deseja exclui-lo?", 36, "Confirmação de exclusão") = 6 Then
+                    If MsgBox("Já existe um arquivo (" & nome & ") na pasta! Deseja exclui-lo?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Confirmação de exclusão") = MsgBoxResult.Yes Then
                         System.IO.File.Delete(strCaminho & "\" & nome)
                     Else
                         Exit Sub
