@@ -56,14 +56,14 @@ Partial Public Class frmLanctoPagar
     End Function
 
     '----------------------------------------------------------------------------------------------------------------------------------
-    Public Function ValidarDoc(ByVal pDatabaseContabil As String) As Boolean
+    Public Function ValidarDoc(ByVal pNumeroDocumento As String) As Boolean
 
         Dim sSQL As String = ""
         Dim rst As New Recordset
 
         sSQL = "SELECT `numerodocumento` "
         sSQL = sSQL + "FROM `pagar` "
-        sSQL = sSQL + "WHERE `numerodocumento` = '" + EscaparSQL(pDatabaseContabil) + "' "
+        sSQL = sSQL + "WHERE `numerodocumento` = '" + EscaparSQL(pNumeroDocumento) + "' "
 
         If classMySQL.Consultar(sSQL, rst, False) Then
             If rst.RecordCount > 0 Then
