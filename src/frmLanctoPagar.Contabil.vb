@@ -23,7 +23,6 @@ Partial Public Class frmLanctoPagar
         Dim idContaPar As Integer = 0
         Dim ContaImpressao As String = ""
         Dim Descricao As String = ""
-        Dim ValorTributo As Double = 0
 
         ' "Custo" writes a credit (Flag C) to the cost type's own account. Any other tipo writes a
         ' debit (Flag D) to the account in txtContaContabil.
