@@ -1,4 +1,0 @@
-Partial Class frmLanctoReceber
-    Inherits System.Windows.Forms.Form
-
-End Class
