@@ -138,7 +138,7 @@ Partial Public Class frmLanctoReceber
             ' This relies on the value having been formatted on lost focus, so zero reads "0,00"
             ' where the decimal separator is a comma.
             If Me.txtValorCentroCusto.Text = "0,00" Then
-                MsgBox("Digite o valor do centro de custo!", 48)
+                MsgBox("Digite o valor do centro de custo!", MsgBoxStyle.Exclamation)
                 Me.txtValorCentroCusto.Focus()
                 Exit Sub
             End If
