@@ -168,14 +168,14 @@ Partial Public Class frmLanctoReceber
     ''' empty list leaves "0,00".
     ''' </summary>
     Private Sub TotalizarCentroCusto()
-        Dim Total As Double
+        Dim Valor As Double
         Dim i As Integer
         Me.txtValorTotCentroCusto.Text = "0,00"
         For i = 0 To Me.lvItemCentroCusto.Items.Count - 1
-            Total = CDbl(Me.lvItemCentroCusto.Items(i).SubItems(3).Text)
+            Valor = CDbl(Me.lvItemCentroCusto.Items(i).SubItems(3).Text)
             ' The running total is parsed back from the box and reformatted each step, e.g.
             ' "1.234,50" plus 100 gives "1.334,50" with comma decimals.
-            Me.txtValorTotCentroCusto.Text = Format(CDbl(Me.txtValorTotCentroCusto.Text) + Total, "standard")
+            Me.txtValorTotCentroCusto.Text = Format(CDbl(Me.txtValorTotCentroCusto.Text) + Valor, "standard")
         Next i
     End Sub
 

@@ -295,14 +295,14 @@ Partial Public Class frmLanctoReceber
     End Sub
 
     Private Sub TotalizarLanctos()
-        Dim PontoPrincipal As Double
+        Dim Valor As Double
         txtValorTotCusto.Text = "0,00"
         For i = 0 To lvItem.Items.Count - 1
-            PontoPrincipal = CDbl(lvItem.Items(i).SubItems.Item(2).Text)
+            Valor = CDbl(lvItem.Items(i).SubItems.Item(2).Text)
             If Mid(lvItem.Items(i).SubItems.Item(3).Text, 1, 1) = "+" Then
-                txtValorTotCusto.Text = Format(CDbl(txtValorTotCusto.Text) + PontoPrincipal, "standard")
+                txtValorTotCusto.Text = Format(CDbl(txtValorTotCusto.Text) + Valor, "standard")
             Else
-                txtValorTotCusto.Text = Format(CDbl(txtValorTotCusto.Text) - PontoPrincipal, "standard")
+                txtValorTotCusto.Text = Format(CDbl(txtValorTotCusto.Text) - Valor, "standard")
             End If
         Next i
     End Sub
@@ -368,21 +368,21 @@ Partial Public Class frmLanctoReceber
         dtpDataVencimento.Select()
     End Sub
     Private Sub TotalizarVenc()
-        Dim PontoPrincipal, ponto1, ponto2 As Double
+        Dim Valor, TotalCusto, TotalVenc As Double
 
         txtValorTotVenc.Text = "0,00"
         For i = 0 To lvItemVenc.Items.Count - 1
-            PontoPrincipal = CDbl(lvItemVenc.Items(i).SubItems.Item(2).Text)
+            Valor = CDbl(lvItemVenc.Items(i).SubItems.Item(2).Text)
 
-            txtValorTotVenc.Text = Format(CDbl(txtValorTotVenc.Text) + PontoPrincipal, "standard")
+            txtValorTotVenc.Text = Format(CDbl(txtValorTotVenc.Text) + Valor, "standard")
         Next i
 
         If CDbl(txtValorTotCusto.Text) > 0 Then
 
-            ponto1 = CDbl(txtValorTotCusto.Text)
-            ponto2 = CDbl(txtValorTotVenc.Text)
+            TotalCusto = CDbl(txtValorTotCusto.Text)
+            TotalVenc = CDbl(txtValorTotVenc.Text)
 
-            If ponto1 < ponto2 Then
+            If TotalCusto < TotalVenc Then
                 MsgBox("Valor do vencimento maior que o valor do Custo, Verifique!", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
@@ -404,19 +404,19 @@ Partial Public Class frmLanctoReceber
         End If
     End Sub
     Public Function FormatConta(ByVal Conta As Object, ByVal mascara_conta As Object) As String
-        Dim ContaFormatada As String = "", conta_CtaMascarada As Integer
+        Dim ContaFormatada As String = "", pos_string As Integer
         If Trim(Conta) <> "" And Trim(Mid(Conta, 5, 1)) <> "." Then
-            conta_CtaMascarada = 1
+            pos_string = 1
             For i = 1 To Len(Conta)
-                If Trim(Mid(mascara_conta, conta_CtaMascarada, 1)) = "." Then
+                If Trim(Mid(mascara_conta, pos_string, 1)) = "." Then
                     ContaFormatada = ContaFormatada & "." & Mid(Conta, i, 1)
-                    conta_CtaMascarada += 2
+                    pos_string += 2
                 Else
                     If Asc(Mid(Conta, i, 1)) < 48 Or Asc(Mid(Conta, i, 1)) > 57 Then
                         Return ""
                     Else
                         ContaFormatada = ContaFormatada & Mid(Conta, i, 1)
-                        conta_CtaMascarada += 1
+                        pos_string += 1
                     End If
                 End If
             Next i

@@ -167,7 +167,7 @@ Partial Public Class frmLanctoReceber
 
     End Sub
 
-    Public Function ValidarDoc(pDatabaseContabil As String) As Boolean
+    Public Function ValidarDoc(pNumeroDocumento As String) As Boolean
         Dim strSQL As String = ""
         Dim rs As Recordset = New Recordset
 
@@ -175,7 +175,7 @@ Partial Public Class frmLanctoReceber
         strSQL = strSQL & "FROM `receber` "
         ' Backslashes and single quotes are doubled so the number stays inside the MySQL string
         ' literal.
-        strSQL = strSQL & "WHERE `numerodocumento` = '" & Replace(Replace(pDatabaseContabil, "\", "\\"), "'", "''") & "' "
+        strSQL = strSQL & "WHERE `numerodocumento` = '" & Replace(Replace(pNumeroDocumento, "\", "\\"), "'", "''") & "' "
 
         ' A failed query also returns False, which the caller reports as an existing document
         ' number.
