@@ -393,11 +393,9 @@ Partial Public Class frmLanctoReceber
 
     Private Sub txtCodigoStringCentroCusto_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles txtCodigoStringCentroCusto.KeyDown
         If e.KeyCode = Keys.Return And txtCodigoStringCentroCusto.Text.Length > 0 Then
-            Dim ContaMascarada As String
             Dim Mascara As String
             Mascara = GetConfig("conta.Mascara")
-            ContaMascarada = FormatConta(txtCodigoStringCentroCusto.Text, Mascara)
-            txtCodigoStringCentroCusto.Text = ContaMascarada
+            txtCodigoStringCentroCusto.Text = FormatConta(txtCodigoStringCentroCusto.Text, Mascara)
             Call LocalizarCentroCustoString(txtCodigoStringCentroCusto.Text)
         ElseIf e.KeyCode = Keys.F3 Then
             Call PesquisarCentroCusto(Me, "LocalizarCentroCusto", "")
