@@ -104,7 +104,7 @@ Public Class frmListFluxoCaixaRealizadoDia
             If rst.RecordCount > 0 Then
                 dblSaldo = rst.Fields("SomaSaldo").Value
             Else
-                dblSaldo = "0.00"
+                dblSaldo = 0
             End If
         End If
         rst.Close()

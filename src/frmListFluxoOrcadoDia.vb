@@ -116,7 +116,7 @@ Public Class frmListFluxoOrcadoDia
             If rs.RecordCount > 0 Then
                 saldoAnterior = rs.Fields("SomaSaldo").Value
             Else
-                saldoAnterior = "0.00"
+                saldoAnterior = 0
             End If
         End If
 

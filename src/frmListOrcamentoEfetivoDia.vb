@@ -157,7 +157,7 @@ Public Class frmListOrcamentoEfetivoDia
         Else
           ' This branch only runs if no row comes back. The aggregate above otherwise always
           ' returns exactly one row.
-          dblSaldoInicial = ("0.00")
+          dblSaldoInicial = 0.00
         End If
       End If
       ' The recordset object is reused for every query below, so it has to be closed before the
@@ -303,7 +303,7 @@ Public Class frmListOrcamentoEfetivoDia
         If (rs.RecordCount > 0) Then
           dblSaldoInicial = rs.Fields("SomaSaldo").Value
         Else
-          dblSaldoInicial = ("0.00")
+          dblSaldoInicial = 0.00
         End If
       End If
       rs.Close()
