@@ -72,7 +72,7 @@ Public Class frmListFluxoCaixaRealizadoDia
 
         Dim iDiaSaldoAtual As Integer = 0
         Dim iDiaAtual As Integer = 0
-        Dim iMesAtual As Integer = 0
+        Dim iDiaSaldoInicial As Integer = 0
         Dim iGravarTotalizador As Integer = 0
 
         ' One holder per day column keeps the closing balance of that day for the Saldo Final
@@ -159,18 +159,17 @@ Public Class frmListFluxoCaixaRealizadoDia
             If rst.RecordCount > 0 Then
                 ' The first two characters of CBData's text form are taken as the day of the
                 ' month, and the same slice later names the DiaNN and sNN columns. This requires
-                ' the machine's date text to begin with a two-digit day. Despite its name,
-                ' iMesAtual holds a day number from here on.
-                iMesAtual = Mid(rst.Fields("CBData").Value, 1, 2)
+                ' the machine's date text to begin with a two-digit day.
+                iDiaSaldoInicial = Mid(rst.Fields("CBData").Value, 1, 2)
             End If
         End If
         rst.Close()
 
         ' Pre-fills the opening balance into every sNN column of the Saldo Inicial row, from day 1
         ' up to the latest day that has movement. If the latest movement is on day 20, this runs
-        ' one INSERT for s01 and UPDATEs for s02 through s20. When there is no movement, iMesAtual
+        ' one INSERT for s01 and UPDATEs for s02 through s20. When there is no movement, iDiaSaldoInicial
         ' stays 0 and nothing is written.
-        For iGravacaoSaldoInicial As Integer = 1 To iMesAtual
+        For iGravacaoSaldoInicial As Integer = 1 To iDiaSaldoInicial
 
             If iGravacaoSaldoInicial = 1 Then
                 ' Day 1 must be an INSERT so that the Saldo Inicial row exists before the UPDATEs
@@ -246,20 +245,20 @@ Public Class frmListFluxoCaixaRealizadoDia
 
                     If iDiaAtual <> CDbl(Mid(rst.Fields("CBData").Value, 1, 2)) And iDiaAtual <> 0 Then
                             ' This loop can only end because the rows arrive in ascending day
-                            ' order, which the ORDER BY CBData above provides; iMesAtual only
+                            ' order, which the ORDER BY CBData above provides; iDiaSaldoInicial only
                             ' counts upward until it meets the row's day.
-                            Do Until iMesAtual = CDbl(Mid(rst.Fields("CBData").Value, 1, 2))
+                            Do Until iDiaSaldoInicial = CDbl(Mid(rst.Fields("CBData").Value, 1, 2))
 
                                 strCmd = "UPDATE rel_fluxo_caixa_periodo_dia set " &
-                                "s" & Format(iMesAtual, "00") & " = '" & SetDoubleMySql(dblSaldo) & "' " &
+                                "s" & Format(iDiaSaldoInicial, "00") & " = '" & SetDoubleMySql(dblSaldo) & "' " &
                                 "where descricao = 'Saldo Inicial' and idusuario = " & usuario.id
                                 Executar(strCmd)
 
-                                iMesAtual += 1
+                                iDiaSaldoInicial += 1
                             Loop
 
                             ' The new day's own Saldo Inicial cell is written here, outside the
-                            ' loop, because the loop stops as soon as iMesAtual reaches that day.
+                            ' loop, because the loop stops as soon as iDiaSaldoInicial reaches that day.
                             strCmd = "UPDATE rel_fluxo_caixa_periodo_dia set " &
                             "s" & Mid(rst.Fields("CBData").Value, 1, 2) & " = '" & SetDoubleMySql(dblSaldo) & "' " &
                             "where descricao = 'Saldo Inicial' and idusuario = " & usuario.id
@@ -308,7 +307,7 @@ Public Class frmListFluxoCaixaRealizadoDia
 
                     ' This is the day that would follow without a gap. The check at the top of the
                     ' loop compares the next row's day against it.
-                    iMesAtual = iDiaAtual + 1
+                    iDiaSaldoInicial = iDiaAtual + 1
 
 
                     rst.MoveNext()
