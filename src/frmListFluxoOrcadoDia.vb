@@ -259,7 +259,7 @@ Public Class frmListFluxoOrcadoDia
                 caminho = caminho & IIf(Strings.Right(caminho, 1) = "\", "", "\") & "relFluxoOrcadoDia_" & Format(dtpInicial.Value, "MMyyyy") & "_" & UCase(strNomeEmpresa) & "_" & Format(Now(), "yyyyMMdd_HHmmss") & ".xlsx"
                 ' Column AF is the 32nd column: A holds the descriptions and B to AF hold days 1
                 ' to 31. The header merges and borders span up to it.
-                Dim collVariable As String = "AF"
+                Dim ultimaColuna As String = "AF"
                 ' Row 5 is the column header, so the loop's first increment puts the first report
                 ' row on row 6. The value is concatenated into cell names such as "A6".
                 Dim qtdVariable As Double = 5
@@ -279,12 +279,12 @@ Public Class frmListFluxoOrcadoDia
                 arquivo.DefaultFontSize = 11 * 20
 
                 ' Montando o cabeçalho do relatório.
-                arquivo.Worksheets(0).Cells.GetSubrange("A1", collVariable & "1").Merged = True
-                arquivo.Worksheets(0).Cells.GetSubrange("A2", collVariable & "2").Merged = True
-                arquivo.Worksheets(0).Cells.GetSubrange("A3", collVariable & "3").Merged = True
+                arquivo.Worksheets(0).Cells.GetSubrange("A1", ultimaColuna & "1").Merged = True
+                arquivo.Worksheets(0).Cells.GetSubrange("A2", ultimaColuna & "2").Merged = True
+                arquivo.Worksheets(0).Cells.GetSubrange("A3", ultimaColuna & "3").Merged = True
 
-                arquivo.Worksheets(0).Cells.GetSubrange("A2", collVariable & "2").Style.FillPattern.SetSolid(Color.White)
-                arquivo.Worksheets(0).Cells.GetSubrange("A3", collVariable & "3").Style.FillPattern.SetSolid(Color.White)
+                arquivo.Worksheets(0).Cells.GetSubrange("A2", ultimaColuna & "2").Style.FillPattern.SetSolid(Color.White)
+                arquivo.Worksheets(0).Cells.GetSubrange("A3", ultimaColuna & "3").Style.FillPattern.SetSolid(Color.White)
 
                 arquivo.Worksheets(0).Cells("A1").Style.Font.Size = 16 * 20
                 arquivo.Worksheets(0).Cells("A1").Style.Font.Italic = True
@@ -292,20 +292,20 @@ Public Class frmListFluxoOrcadoDia
                 arquivo.Worksheets(0).Cells("A1").Style.Font.Weight = 700
                 arquivo.Worksheets(0).Cells("A1").Value = BuscarDadosEmpresa("razao_social")
 
-                arquivo.Worksheets(0).Cells.GetSubrange("A1", collVariable & "1").SetBorders(GemBox.Spreadsheet.MultipleBorders.Top, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
-                arquivo.Worksheets(0).Cells.GetSubrange("A1", collVariable & "1").SetBorders(GemBox.Spreadsheet.MultipleBorders.Bottom, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
+                arquivo.Worksheets(0).Cells.GetSubrange("A1", ultimaColuna & "1").SetBorders(GemBox.Spreadsheet.MultipleBorders.Top, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
+                arquivo.Worksheets(0).Cells.GetSubrange("A1", ultimaColuna & "1").SetBorders(GemBox.Spreadsheet.MultipleBorders.Bottom, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
 
                 arquivo.Worksheets(0).Cells("A2").Style.Font.Size = 16 * 20
                 arquivo.Worksheets(0).Cells("A2").Style.Font.Italic = True
                 arquivo.Worksheets(0).Cells("A2").Value = tituloArquivo
 
                 arquivo.Worksheets(0).Cells("A3").Value = "Mês: " & Format(dtpInicial.Value, "MM/yyyy")
-                arquivo.Worksheets(0).Cells.GetSubrange("A3", collVariable & "3").SetBorders(GemBox.Spreadsheet.MultipleBorders.Bottom, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
+                arquivo.Worksheets(0).Cells.GetSubrange("A3", ultimaColuna & "3").SetBorders(GemBox.Spreadsheet.MultipleBorders.Bottom, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
 
                 ' The left border goes on column A only and the right border on the whole block B1
                 ' to AF3, so together they frame the three header rows.
                 arquivo.Worksheets(0).Cells.GetSubrange("A1", "A3").SetBorders(GemBox.Spreadsheet.MultipleBorders.Left, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
-                arquivo.Worksheets(0).Cells.GetSubrange("B1", collVariable & "3").SetBorders(GemBox.Spreadsheet.MultipleBorders.Right, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
+                arquivo.Worksheets(0).Cells.GetSubrange("B1", ultimaColuna & "3").SetBorders(GemBox.Spreadsheet.MultipleBorders.Right, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
 
                 arquivo.Worksheets(0).Cells("A5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
                 arquivo.Worksheets(0).Cells("A5").Style.Font.Weight = 700
