@@ -49,8 +49,8 @@ Public Class frmListCCPagar
 
     ''' <summary>Opens the period's rows in the report viewer, with the company header and the period.</summary>
     Private Sub ImprimirRelatorio()
-        Dim f1 As New frmAguarde("Aguarde! Imprimindo...")
-        f1.Show(Me)
+        Dim aguarde As New frmAguarde("Aguarde! Imprimindo...")
+        aguarde.Show(Me)
 
         Dim rs As New Recordset
         If classMySQL.Consultar(Consulta(), rs, True, dtpInicial.Value.Date, dtpFinal.Value.Date) Then
@@ -68,7 +68,7 @@ Public Class frmListCCPagar
                 MsgBox("O arquivo `" & strRelatorio & "` não foi encontrado!", MsgBoxStyle.Exclamation)
             End If
         End If
-        f1.Close()
+        aguarde.Close()
     End Sub
 
 End Class

@@ -23,8 +23,8 @@ Public Class frmListOrcamentosSintetico
 
         ' The wait form is shown before any query and must be closed on every exit path, including
         ' the early return for an empty result.
-        Dim f1 As New frmAguarde("Aguarde! Imprimindo...")
-        f1.Show(Me)
+        Dim aguarde As New frmAguarde("Aguarde! Imprimindo...")
+        aguarde.Show(Me)
         Dim nomeRelatorio As String = "\Rel\relOrcamentoSintetico.rpt"
         Dim rpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
         Dim strSql As String = ""
@@ -75,13 +75,13 @@ Public Class frmListOrcamentosSintetico
                 End While
             Else
                 MsgBox("Sem registros para imprimir.", MsgBoxStyle.Information, "Atenção")
-                f1.Close()
+                aguarde.Close()
                 Exit Sub
             End If
             rs.Close()
         Else
             ' A failed query stops here, so this user's rows of an earlier run are not shown.
-            f1.Close()
+            aguarde.Close()
             Exit Sub
         End If
         ' Ordering by id replays the insertion order, which follows the source ORDER BY Data.
@@ -105,7 +105,7 @@ Public Class frmListOrcamentosSintetico
                 MsgBox("O arquivo `relOrcamentoSintetico.rpt` não foi encontrado!", MsgBoxStyle.Exclamation)
             End If
         End If
-        f1.Close()
+        aguarde.Close()
     End Sub
 
     Private Sub btExportar_Click(sender As Object, e As EventArgs) Handles btExportar.Click
@@ -119,8 +119,8 @@ Public Class frmListOrcamentosSintetico
 
         ' Shown before the folder dialog, so it stays open while the user picks a folder; each
         ' early exit closes it.
-        Dim f1 As New frmAguarde("Aguarde! Exportando...")
-        f1.Show(Me)
+        Dim aguarde As New frmAguarde("Aguarde! Exportando...")
+        aguarde.Show(Me)
         Dim local As String = ""
 
         If fbd.ShowDialog(Me) = DialogResult.OK Then local = fbd.SelectedPath
@@ -128,7 +128,7 @@ Public Class frmListOrcamentosSintetico
         ' A cancelled dialog or an empty path stops the export before any query or table change.
         If Not local.Length > 0 Then
             MsgBox("Selecione o local onde será salvo o arquivo antes de continuar.", MsgBoxStyle.Exclamation, "Atenção!")
-            f1.Close()
+            aguarde.Close()
             Exit Sub
         End If
 
@@ -175,13 +175,13 @@ Public Class frmListOrcamentosSintetico
                 End While
             Else
                 MsgBox("Sem registros para exportar.", MsgBoxStyle.Information, "Atenção")
-                f1.Close()
+                aguarde.Close()
                 Exit Sub
             End If
             rs.Close()
         Else
             ' A failed query stops here, so this user's rows of an earlier run are not shown.
-            f1.Close()
+            aguarde.Close()
             Exit Sub
         End If
 
@@ -281,7 +281,7 @@ Public Class frmListOrcamentosSintetico
 
             End If
         End If
-        f1.Close()
+        aguarde.Close()
     End Sub
 
     ''' <summary>
