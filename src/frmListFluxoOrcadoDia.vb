@@ -289,7 +289,7 @@ Public Class frmListFluxoOrcadoDia
                 arquivo.Worksheets(0).Cells("A1").Style.Font.Size = 16 * 20
                 arquivo.Worksheets(0).Cells("A1").Style.Font.Italic = True
                 ' A weight of 700 is bold.
-                arquivo.Worksheets(0).Cells("A1").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("A1").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("A1").Value = BuscarDadosEmpresa("razao_social")
 
                 arquivo.Worksheets(0).Cells.GetSubrange("A1", ultimaColuna & "1").SetBorders(GemBox.Spreadsheet.MultipleBorders.Top, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
@@ -308,162 +308,162 @@ Public Class frmListFluxoOrcadoDia
                 arquivo.Worksheets(0).Cells.GetSubrange("B1", ultimaColuna & "3").SetBorders(GemBox.Spreadsheet.MultipleBorders.Right, Color.Black, GemBox.Spreadsheet.LineStyle.Thin)
 
                 arquivo.Worksheets(0).Cells("A5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("A5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("A5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("A5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("A5").Value = "Descrição"
 
                 arquivo.Worksheets(0).Cells("B5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("B5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("B5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("B5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("B5").Value = "Dia 01"
 
                 arquivo.Worksheets(0).Cells("C5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("C5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("C5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("C5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("C5").Value = "Dia 02"
 
                 arquivo.Worksheets(0).Cells("D5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("D5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("D5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("D5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("D5").Value = "Dia 03"
 
                 arquivo.Worksheets(0).Cells("E5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("E5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("E5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("E5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("E5").Value = "Dia 04"
 
                 arquivo.Worksheets(0).Cells("F5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("F5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("F5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("F5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("F5").Value = "Dia 05"
 
                 arquivo.Worksheets(0).Cells("G5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("G5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("G5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("G5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("G5").Value = "Dia 06"
 
                 arquivo.Worksheets(0).Cells("H5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("H5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("H5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("H5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("H5").Value = "Dia 07"
 
                 arquivo.Worksheets(0).Cells("I5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("I5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("I5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("I5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("I5").Value = "Dia 08"
 
                 arquivo.Worksheets(0).Cells("J5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("J5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("J5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("J5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("J5").Value = "Dia 09"
 
                 arquivo.Worksheets(0).Cells("K5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("K5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("K5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("K5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("K5").Value = "Dia 10"
 
                 arquivo.Worksheets(0).Cells("L5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("L5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("L5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("L5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("L5").Value = "Dia 11"
 
                 arquivo.Worksheets(0).Cells("M5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("M5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("M5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("M5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("M5").Value = "Dia 12"
 
                 arquivo.Worksheets(0).Cells("N5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("N5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("N5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("N5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("N5").Value = "Dia 13"
 
                 arquivo.Worksheets(0).Cells("O5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("O5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("O5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("O5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("O5").Value = "Dia 14"
 
                 arquivo.Worksheets(0).Cells("P5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("P5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("P5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("P5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("P5").Value = "Dia 15"
 
                 arquivo.Worksheets(0).Cells("Q5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("Q5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("Q5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("Q5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("Q5").Value = "Dia 16"
 
                 arquivo.Worksheets(0).Cells("R5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("R5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("R5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("R5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("R5").Value = "Dia 17"
 
                 arquivo.Worksheets(0).Cells("S5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("S5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("S5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("S5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("S5").Value = "Dia 18"
 
                 arquivo.Worksheets(0).Cells("T5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("T5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("T5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("T5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("T5").Value = "Dia 19"
 
                 arquivo.Worksheets(0).Cells("U5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("U5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("U5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("U5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("U5").Value = "Dia 20"
 
                 arquivo.Worksheets(0).Cells("V5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("V5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("V5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("V5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("V5").Value = "Dia 21"
 
                 arquivo.Worksheets(0).Cells("W5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("W5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("W5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("W5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("W5").Value = "Dia 22"
 
                 arquivo.Worksheets(0).Cells("X5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("X5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("X5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("X5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("X5").Value = "Dia 23"
 
                 arquivo.Worksheets(0).Cells("Y5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("Y5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("Y5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("Y5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("Y5").Value = "Dia 24"
 
                 arquivo.Worksheets(0).Cells("Z5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("Z5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("Z5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("Z5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("Z5").Value = "Dia 25"
 
                 arquivo.Worksheets(0).Cells("AA5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("AA5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("AA5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("AA5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("AA5").Value = "Dia 26"
 
                 arquivo.Worksheets(0).Cells("AB5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("AB5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("AB5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("AB5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("AB5").Value = "Dia 27"
 
                 arquivo.Worksheets(0).Cells("AC5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("AC5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("AC5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("AC5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("AC5").Value = "Dia 28"
 
                 arquivo.Worksheets(0).Cells("AD5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("AD5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("AD5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("AD5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("AD5").Value = "Dia 29"
 
                 arquivo.Worksheets(0).Cells("AE5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("AE5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("AE5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("AE5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("AE5").Value = "Dia 30"
 
                 arquivo.Worksheets(0).Cells("AF5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-                arquivo.Worksheets(0).Cells("AF5").Style.Font.Weight = 700
+                arquivo.Worksheets(0).Cells("AF5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
                 arquivo.Worksheets(0).Cells("AF5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
                 arquivo.Worksheets(0).Cells("AF5").Value = "Dia 31"
 

@@ -490,7 +490,7 @@ Public Class frmListOrcamentoEfetivoDia
           pXL.Worksheets(0).Cells("A1").Style.Font.Size = 320
           pXL.Worksheets(0).Cells("A1").Style.Font.Italic = True
           ' A weight of 700 is bold.
-          pXL.Worksheets(0).Cells("A1").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("A1").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           ' Row 1 holds the company's registered name.
           pXL.Worksheets(0).Cells("A1").Value = modLocal.BuscarDadosEmpresa("razao_social")
 
@@ -514,318 +514,318 @@ Public Class frmListOrcamentoEfetivoDia
           ' its "Real." header in the next one: day 01 is B and C, day 13 is Z and AA, day 31 is
           ' BJ and BK.
           pXL.Worksheets(0).Cells("A5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("A5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("A5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("A5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("A5").Value = "Descrição"
 
           pXL.Worksheets(0).Cells("B5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("B5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("B5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("B5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("B5").Value = "Dia 01 - Prev."
 
           pXL.Worksheets(0).Cells("C5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("C5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("C5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("C5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("C5").Value = "Dia 01 - Real."
 
 
           pXL.Worksheets(0).Cells("D5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("D5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("D5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("D5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("D5").Value = "Dia 02 - Prev."
 
           pXL.Worksheets(0).Cells("E5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("E5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("E5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("E5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("E5").Value = "Dia 02 - Real."
 
           pXL.Worksheets(0).Cells("F5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("F5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("F5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("F5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("F5").Value = "Dia 03 - Prev."
 
           pXL.Worksheets(0).Cells("G5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("G5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("G5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("G5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("G5").Value = "Dia 03 - Real."
 
           pXL.Worksheets(0).Cells("H5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("H5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("H5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("H5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("H5").Value = "Dia 04 - Prev."
 
           pXL.Worksheets(0).Cells("I5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("I5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("I5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("I5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("I5").Value = "Dia 04 - Real."
 
           pXL.Worksheets(0).Cells("J5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("J5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("J5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("J5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("J5").Value = "Dia 05 - Prev."
 
           pXL.Worksheets(0).Cells("K5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("K5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("K5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("K5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("K5").Value = "Dia 05 - Real."
 
           pXL.Worksheets(0).Cells("L5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("L5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("L5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("L5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("L5").Value = "Dia 06 - Prev."
 
           pXL.Worksheets(0).Cells("M5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("M5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("M5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("M5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("M5").Value = "Dia 06 - Real."
 
           pXL.Worksheets(0).Cells("N5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("N5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("N5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("N5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("N5").Value = "Dia 07 - Prev."
 
           pXL.Worksheets(0).Cells("O5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("O5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("O5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("O5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("O5").Value = "Dia 07 - Real."
 
           pXL.Worksheets(0).Cells("P5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("P5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("P5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("P5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("P5").Value = "Dia 08 - Prev."
 
           pXL.Worksheets(0).Cells("Q5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("Q5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("Q5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("Q5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("Q5").Value = "Dia 08 - Real."
 
           pXL.Worksheets(0).Cells("R5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("R5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("R5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("R5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("R5").Value = "Dia 09 - Prev."
 
           pXL.Worksheets(0).Cells("S5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("S5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("S5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("S5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("S5").Value = "Dia 09 - Real."
 
           pXL.Worksheets(0).Cells("T5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("T5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("T5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("T5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("T5").Value = "Dia 10 - Prev."
 
           pXL.Worksheets(0).Cells("U5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("U5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("U5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("U5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("U5").Value = "Dia 10 - Real."
 
           pXL.Worksheets(0).Cells("V5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("V5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("V5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("V5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("V5").Value = "Dia 11 - Prev."
 
           pXL.Worksheets(0).Cells("W5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("W5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("W5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("W5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("W5").Value = "Dia 11 - Real."
 
           pXL.Worksheets(0).Cells("X5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("X5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("X5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("X5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("X5").Value = "Dia 12 - Prev."
 
           pXL.Worksheets(0).Cells("Y5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("Y5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("Y5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("Y5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("Y5").Value = "Dia 12 - Real."
 
           pXL.Worksheets(0).Cells("Z5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("Z5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("Z5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("Z5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("Z5").Value = "Dia 13 - Prev."
 
           pXL.Worksheets(0).Cells("AA5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AA5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AA5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AA5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AA5").Value = "Dia 13 - Real."
 
           pXL.Worksheets(0).Cells("AB5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AB5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AB5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AB5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AB5").Value = "Dia 14 - Prev."
 
           pXL.Worksheets(0).Cells("AC5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AC5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AC5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AC5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AC5").Value = "Dia 14 - Real."
 
           pXL.Worksheets(0).Cells("AD5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AD5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AD5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AD5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AD5").Value = "Dia 15 - Prev."
 
           pXL.Worksheets(0).Cells("AE5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AE5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AE5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AE5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AE5").Value = "Dia 15 - Real."
 
           pXL.Worksheets(0).Cells("AF5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AF5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AF5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AF5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AF5").Value = "Dia 16 - Prev."
 
           pXL.Worksheets(0).Cells("AG5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AG5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AG5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AG5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AG5").Value = "Dia 16 - Real."
 
           pXL.Worksheets(0).Cells("AH5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AH5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AH5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AH5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AH5").Value = "Dia 17 - Prev."
 
           pXL.Worksheets(0).Cells("AI5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AI5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AI5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AI5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AI5").Value = "Dia 17 - Real."
 
           pXL.Worksheets(0).Cells("AJ5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AJ5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AJ5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AJ5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AJ5").Value = "Dia 18 - Prev."
 
           pXL.Worksheets(0).Cells("AK5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AK5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AK5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AK5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AK5").Value = "Dia 18 - Real."
 
           pXL.Worksheets(0).Cells("AL5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AL5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AL5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AL5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AL5").Value = "Dia 19 - Prev."
 
           pXL.Worksheets(0).Cells("AM5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AM5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AM5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AM5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AM5").Value = "Dia 19 - Real."
 
           pXL.Worksheets(0).Cells("AN5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AN5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AN5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AN5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AN5").Value = "Dia 20 - Prev."
 
           pXL.Worksheets(0).Cells("AO5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AO5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AO5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AO5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AO5").Value = "Dia 20 - Real."
 
           pXL.Worksheets(0).Cells("AP5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AP5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AP5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AP5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AP5").Value = "Dia 21 - Prev."
 
           pXL.Worksheets(0).Cells("AQ5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AQ5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AQ5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AQ5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AQ5").Value = "Dia 21 - Real."
 
           pXL.Worksheets(0).Cells("AR5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AR5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AR5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AR5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AR5").Value = "Dia 22 - Prev."
 
           pXL.Worksheets(0).Cells("AS5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AS5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AS5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AS5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AS5").Value = "Dia 22 - Real."
 
           pXL.Worksheets(0).Cells("AT5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AT5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AT5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AT5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AT5").Value = "Dia 23 - Prev."
 
           pXL.Worksheets(0).Cells("AU5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AU5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AU5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AU5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AU5").Value = "Dia 23 - Real."
 
           pXL.Worksheets(0).Cells("AV5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AV5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AV5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AV5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AV5").Value = "Dia 24 - Prev."
 
           pXL.Worksheets(0).Cells("AW5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AW5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AW5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AW5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AW5").Value = "Dia 24 - Real."
 
           pXL.Worksheets(0).Cells("AX5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AX5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AX5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AX5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AX5").Value = "Dia 25 - Prev."
 
           pXL.Worksheets(0).Cells("AY5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AY5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AY5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AY5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AY5").Value = "Dia 25 - Real."
 
           pXL.Worksheets(0).Cells("AZ5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("AZ5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("AZ5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("AZ5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("AZ5").Value = "Dia 26 - Prev."
 
           pXL.Worksheets(0).Cells("BA5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BA5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BA5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BA5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BA5").Value = "Dia 26 - Real."
 
           pXL.Worksheets(0).Cells("BB5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BB5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BB5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BB5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BB5").Value = "Dia 27 - Prev."
 
           pXL.Worksheets(0).Cells("BC5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BC5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BC5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BC5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BC5").Value = "Dia 27 - Real."
 
           pXL.Worksheets(0).Cells("BD5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BD5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BD5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BD5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BD5").Value = "Dia 28 - Prev."
 
           pXL.Worksheets(0).Cells("BE5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BE5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BE5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BE5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BE5").Value = "Dia 28 - Real."
 
           pXL.Worksheets(0).Cells("BF5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BF5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BF5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BF5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BF5").Value = "Dia 29 - Prev."
 
           pXL.Worksheets(0).Cells("BG5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BG5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BG5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BG5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BG5").Value = "Dia 29 - Real."
 
           pXL.Worksheets(0).Cells("BH5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BH5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BH5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BH5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BH5").Value = "Dia 30 - Prev."
 
           pXL.Worksheets(0).Cells("BI5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BI5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BI5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BI5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BI5").Value = "Dia 30 - Real."
 
           pXL.Worksheets(0).Cells("BJ5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BJ5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BJ5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BJ5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BJ5").Value = "Dia 31 - Prev."
 
           pXL.Worksheets(0).Cells("BK5").Style.HorizontalAlignment = GemBox.Spreadsheet.HorizontalAlignmentStyle.Center
-          pXL.Worksheets(0).Cells("BK5").Style.Font.Weight = 700
+          pXL.Worksheets(0).Cells("BK5").Style.Font.Weight = GemBox.Spreadsheet.ExcelFont.BoldWeight
           pXL.Worksheets(0).Cells("BK5").Style.FillPattern.SetSolid(Color.FromArgb(191, 191, 191))
           pXL.Worksheets(0).Cells("BK5").Value = "Dia 31 - Real."
 
