@@ -317,7 +317,7 @@ Public Class frmPrincipal
         ' False makes Tick report "up to date" and error results to the user.
         AutoUpdate.modUpdate.bolVerificacaoInicial = False
 
-        AutoUpdate.modUpdate.IniciaVerificacao("S", CType(0, AutoUpdate.modPrincipal.TipoUpdate))
+        AutoUpdate.modUpdate.IniciaVerificacao("S", AutoUpdate.modPrincipal.TipoUpdate.Sistema)
     End Sub
 
     ''' <summary>
