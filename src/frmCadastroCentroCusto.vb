@@ -104,7 +104,7 @@ Public Class frmCadastroCentroCusto
         Call Salvar()
     End Sub
 
-    Private Sub FrmCadastroLote_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub frmCadastroCentroCusto_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.Escape Then
             Me.Close()
         ElseIf e.KeyCode = Keys.L And e.Control Then
@@ -114,7 +114,7 @@ Public Class frmCadastroCentroCusto
         End If
     End Sub
 
-    Private Sub BtLimparContaInicial_Click(sender As Object, e As EventArgs) Handles btLimparConta.Click
+    Private Sub BtLimparConta_Click(sender As Object, e As EventArgs) Handles btLimparConta.Click
         Me.txtCodigoConta.Text = ""
         Me.txtDescricaoConta.Text = ""
         Me.txtConta.Text = ""
