@@ -104,7 +104,7 @@ Public Class frmPrincipal
         ' lengths and leap years come from AddMonths, for example 28 or 29 for February.
         DataFinalAberto = DataInicialAberto.AddMonths(1).AddDays(-1)
 
-        Dim intUsuarioNaoADM As Boolean = True
+        Dim blnUsuarioNaoADM As Boolean = True
 
         ' The maintenance menu stays only for the "admin" login whose password matches
         ' senha_admin. And does not short-circuit, so both sides are evaluated.
@@ -112,7 +112,7 @@ Public Class frmPrincipal
             MenuManutencao.Enabled = False
             MenuManutencao.Visible = False
         Else
-            intUsuarioNaoADM = False
+            blnUsuarioNaoADM = False
         End If
 
         TelaEspera.Close()
