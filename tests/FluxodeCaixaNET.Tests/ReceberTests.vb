@@ -242,7 +242,7 @@ Public Class ReceberTests
         f.txtValorCentroCusto.Text = "1,5"
         Dim tecla As New KeyPressEventArgs(","c)
         f.txtValorCentroCusto.GetType.GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.txtValorCentroCusto, {tecla})
-        Assert.Equal(Chr(0), tecla.KeyChar)
+        Assert.Equal(ControlChars.NullChar, tecla.KeyChar)
         FecharTudo()
     End Sub
 
