@@ -262,7 +262,7 @@ Public Class frmListFluxoOrcadoDia
                 Dim ultimaColuna As String = "AF"
                 ' Row 5 is the column header, so the loop's first increment puts the first report
                 ' row on row 6. The value is concatenated into cell names such as "A6".
-                Dim qtdVariable As Double = 5
+                Dim ultimaLinha As Double = 5
 
                 ' Crio o arquivo do excel com o gembox.
                 Dim arquivo As New GemBox.Spreadsheet.ExcelFile
@@ -507,18 +507,18 @@ Public Class frmListFluxoOrcadoDia
                 arquivo.Worksheets(0).Columns(33).Width = 2920
 
                 While rs.EOF = False
-                    qtdVariable += 1
+                    ultimaLinha += 1
 
-                    arquivo.Worksheets(0).Cells("A" & qtdVariable).Value = rs.Fields("Descricao").Value
+                    arquivo.Worksheets(0).Cells("A" & ultimaLinha).Value = rs.Fields("Descricao").Value
 
                     ' The 'Saldo Inicial' row shows its sNN balances in the day columns. Entry
                     ' rows show their DiaNN amounts instead.
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("B" & qtdVariable).Value = rs.Fields("s01").Value
-                        arquivo.Worksheets(0).Cells("B" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("B" & ultimaLinha).Value = rs.Fields("s01").Value
+                        arquivo.Worksheets(0).Cells("B" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("B" & qtdVariable).Value = rs.Fields("dia01").Value
-                        arquivo.Worksheets(0).Cells("B" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("B" & ultimaLinha).Value = rs.Fields("dia01").Value
+                        arquivo.Worksheets(0).Cells("B" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         ' saldoDiaNN is overwritten by every entry row that has a balance for that
                         ' day. After the loop it holds the balance after the last entry of the
@@ -530,11 +530,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("C" & qtdVariable).Value = rs.Fields("s02").Value
-                        arquivo.Worksheets(0).Cells("C" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("C" & ultimaLinha).Value = rs.Fields("s02").Value
+                        arquivo.Worksheets(0).Cells("C" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("C" & qtdVariable).Value = rs.Fields("dia02").Value
-                        arquivo.Worksheets(0).Cells("C" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("C" & ultimaLinha).Value = rs.Fields("dia02").Value
+                        arquivo.Worksheets(0).Cells("C" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s02").Value.ToString) = False Then
                             saldoDia02 = rs.Fields("s02").Value
@@ -542,11 +542,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("D" & qtdVariable).Value = rs.Fields("s03").Value
-                        arquivo.Worksheets(0).Cells("D" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("D" & ultimaLinha).Value = rs.Fields("s03").Value
+                        arquivo.Worksheets(0).Cells("D" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("D" & qtdVariable).Value = rs.Fields("dia03").Value
-                        arquivo.Worksheets(0).Cells("D" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("D" & ultimaLinha).Value = rs.Fields("dia03").Value
+                        arquivo.Worksheets(0).Cells("D" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s03").Value.ToString) = False Then
                             saldoDia03 = rs.Fields("s03").Value
@@ -554,11 +554,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("E" & qtdVariable).Value = rs.Fields("s04").Value
-                        arquivo.Worksheets(0).Cells("E" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("E" & ultimaLinha).Value = rs.Fields("s04").Value
+                        arquivo.Worksheets(0).Cells("E" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("E" & qtdVariable).Value = rs.Fields("dia04").Value
-                        arquivo.Worksheets(0).Cells("E" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("E" & ultimaLinha).Value = rs.Fields("dia04").Value
+                        arquivo.Worksheets(0).Cells("E" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s04").Value.ToString) = False Then
                             saldoDia04 = rs.Fields("s04").Value
@@ -566,11 +566,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("F" & qtdVariable).Value = rs.Fields("s05").Value
-                        arquivo.Worksheets(0).Cells("F" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("F" & ultimaLinha).Value = rs.Fields("s05").Value
+                        arquivo.Worksheets(0).Cells("F" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("F" & qtdVariable).Value = rs.Fields("dia05").Value
-                        arquivo.Worksheets(0).Cells("F" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("F" & ultimaLinha).Value = rs.Fields("dia05").Value
+                        arquivo.Worksheets(0).Cells("F" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s05").Value.ToString) = False Then
                             saldoDia05 = rs.Fields("s05").Value
@@ -578,11 +578,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("G" & qtdVariable).Value = rs.Fields("s06").Value
-                        arquivo.Worksheets(0).Cells("G" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("G" & ultimaLinha).Value = rs.Fields("s06").Value
+                        arquivo.Worksheets(0).Cells("G" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("G" & qtdVariable).Value = rs.Fields("dia06").Value
-                        arquivo.Worksheets(0).Cells("G" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("G" & ultimaLinha).Value = rs.Fields("dia06").Value
+                        arquivo.Worksheets(0).Cells("G" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s06").Value.ToString) = False Then
                             saldoDia06 = rs.Fields("s06").Value
@@ -590,11 +590,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("H" & qtdVariable).Value = rs.Fields("s07").Value
-                        arquivo.Worksheets(0).Cells("H" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("H" & ultimaLinha).Value = rs.Fields("s07").Value
+                        arquivo.Worksheets(0).Cells("H" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("H" & qtdVariable).Value = rs.Fields("dia07").Value
-                        arquivo.Worksheets(0).Cells("H" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("H" & ultimaLinha).Value = rs.Fields("dia07").Value
+                        arquivo.Worksheets(0).Cells("H" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s07").Value.ToString) = False Then
                             saldoDia07 = rs.Fields("s07").Value
@@ -602,11 +602,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("I" & qtdVariable).Value = rs.Fields("s08").Value
-                        arquivo.Worksheets(0).Cells("I" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("I" & ultimaLinha).Value = rs.Fields("s08").Value
+                        arquivo.Worksheets(0).Cells("I" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("I" & qtdVariable).Value = rs.Fields("dia08").Value
-                        arquivo.Worksheets(0).Cells("I" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("I" & ultimaLinha).Value = rs.Fields("dia08").Value
+                        arquivo.Worksheets(0).Cells("I" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s08").Value.ToString) = False Then
                             saldoDia08 = rs.Fields("s08").Value
@@ -614,11 +614,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("J" & qtdVariable).Value = rs.Fields("s09").Value
-                        arquivo.Worksheets(0).Cells("J" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("J" & ultimaLinha).Value = rs.Fields("s09").Value
+                        arquivo.Worksheets(0).Cells("J" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("J" & qtdVariable).Value = rs.Fields("dia09").Value
-                        arquivo.Worksheets(0).Cells("J" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("J" & ultimaLinha).Value = rs.Fields("dia09").Value
+                        arquivo.Worksheets(0).Cells("J" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s09").Value.ToString) = False Then
                             saldoDia09 = rs.Fields("s09").Value
@@ -626,11 +626,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("K" & qtdVariable).Value = rs.Fields("s10").Value
-                        arquivo.Worksheets(0).Cells("K" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("K" & ultimaLinha).Value = rs.Fields("s10").Value
+                        arquivo.Worksheets(0).Cells("K" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("K" & qtdVariable).Value = rs.Fields("dia10").Value
-                        arquivo.Worksheets(0).Cells("K" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("K" & ultimaLinha).Value = rs.Fields("dia10").Value
+                        arquivo.Worksheets(0).Cells("K" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s10").Value.ToString) = False Then
                             saldoDia10 = rs.Fields("s10").Value
@@ -638,11 +638,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("L" & qtdVariable).Value = rs.Fields("s11").Value
-                        arquivo.Worksheets(0).Cells("L" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("L" & ultimaLinha).Value = rs.Fields("s11").Value
+                        arquivo.Worksheets(0).Cells("L" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("L" & qtdVariable).Value = rs.Fields("dia11").Value
-                        arquivo.Worksheets(0).Cells("L" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("L" & ultimaLinha).Value = rs.Fields("dia11").Value
+                        arquivo.Worksheets(0).Cells("L" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s11").Value.ToString) = False Then
                             saldoDia11 = rs.Fields("s11").Value
@@ -650,11 +650,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("M" & qtdVariable).Value = rs.Fields("s12").Value
-                        arquivo.Worksheets(0).Cells("M" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("M" & ultimaLinha).Value = rs.Fields("s12").Value
+                        arquivo.Worksheets(0).Cells("M" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("M" & qtdVariable).Value = rs.Fields("dia12").Value
-                        arquivo.Worksheets(0).Cells("M" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("M" & ultimaLinha).Value = rs.Fields("dia12").Value
+                        arquivo.Worksheets(0).Cells("M" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s12").Value.ToString) = False Then
                             saldoDia12 = rs.Fields("s12").Value
@@ -662,11 +662,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("N" & qtdVariable).Value = rs.Fields("s13").Value
-                        arquivo.Worksheets(0).Cells("N" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("N" & ultimaLinha).Value = rs.Fields("s13").Value
+                        arquivo.Worksheets(0).Cells("N" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("N" & qtdVariable).Value = rs.Fields("dia13").Value
-                        arquivo.Worksheets(0).Cells("N" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("N" & ultimaLinha).Value = rs.Fields("dia13").Value
+                        arquivo.Worksheets(0).Cells("N" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s13").Value.ToString) = False Then
                             saldoDia13 = rs.Fields("s13").Value
@@ -674,11 +674,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("O" & qtdVariable).Value = rs.Fields("s14").Value
-                        arquivo.Worksheets(0).Cells("O" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("O" & ultimaLinha).Value = rs.Fields("s14").Value
+                        arquivo.Worksheets(0).Cells("O" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("O" & qtdVariable).Value = rs.Fields("dia14").Value
-                        arquivo.Worksheets(0).Cells("O" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("O" & ultimaLinha).Value = rs.Fields("dia14").Value
+                        arquivo.Worksheets(0).Cells("O" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s14").Value.ToString) = False Then
                             saldoDia14 = rs.Fields("s14").Value
@@ -686,11 +686,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("P" & qtdVariable).Value = rs.Fields("s15").Value
-                        arquivo.Worksheets(0).Cells("P" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("P" & ultimaLinha).Value = rs.Fields("s15").Value
+                        arquivo.Worksheets(0).Cells("P" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("P" & qtdVariable).Value = rs.Fields("dia15").Value
-                        arquivo.Worksheets(0).Cells("P" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("P" & ultimaLinha).Value = rs.Fields("dia15").Value
+                        arquivo.Worksheets(0).Cells("P" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s15").Value.ToString) = False Then
                             saldoDia15 = rs.Fields("s15").Value
@@ -698,11 +698,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("Q" & qtdVariable).Value = rs.Fields("s16").Value
-                        arquivo.Worksheets(0).Cells("Q" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("Q" & ultimaLinha).Value = rs.Fields("s16").Value
+                        arquivo.Worksheets(0).Cells("Q" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("Q" & qtdVariable).Value = rs.Fields("dia16").Value
-                        arquivo.Worksheets(0).Cells("Q" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("Q" & ultimaLinha).Value = rs.Fields("dia16").Value
+                        arquivo.Worksheets(0).Cells("Q" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s16").Value.ToString) = False Then
                             saldoDia16 = rs.Fields("s16").Value
@@ -710,11 +710,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("R" & qtdVariable).Value = rs.Fields("s17").Value
-                        arquivo.Worksheets(0).Cells("R" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("R" & ultimaLinha).Value = rs.Fields("s17").Value
+                        arquivo.Worksheets(0).Cells("R" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("R" & qtdVariable).Value = rs.Fields("dia17").Value
-                        arquivo.Worksheets(0).Cells("R" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("R" & ultimaLinha).Value = rs.Fields("dia17").Value
+                        arquivo.Worksheets(0).Cells("R" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s17").Value.ToString) = False Then
                             saldoDia17 = rs.Fields("s17").Value
@@ -722,11 +722,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("S" & qtdVariable).Value = rs.Fields("s18").Value
-                        arquivo.Worksheets(0).Cells("S" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("S" & ultimaLinha).Value = rs.Fields("s18").Value
+                        arquivo.Worksheets(0).Cells("S" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("S" & qtdVariable).Value = rs.Fields("dia18").Value
-                        arquivo.Worksheets(0).Cells("S" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("S" & ultimaLinha).Value = rs.Fields("dia18").Value
+                        arquivo.Worksheets(0).Cells("S" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s18").Value.ToString) = False Then
                             saldoDia18 = rs.Fields("s18").Value
@@ -734,11 +734,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("T" & qtdVariable).Value = rs.Fields("s19").Value
-                        arquivo.Worksheets(0).Cells("T" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("T" & ultimaLinha).Value = rs.Fields("s19").Value
+                        arquivo.Worksheets(0).Cells("T" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("T" & qtdVariable).Value = rs.Fields("dia19").Value
-                        arquivo.Worksheets(0).Cells("T" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("T" & ultimaLinha).Value = rs.Fields("dia19").Value
+                        arquivo.Worksheets(0).Cells("T" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s19").Value.ToString) = False Then
                             saldoDia19 = rs.Fields("s19").Value
@@ -746,11 +746,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("U" & qtdVariable).Value = rs.Fields("s20").Value
-                        arquivo.Worksheets(0).Cells("U" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("U" & ultimaLinha).Value = rs.Fields("s20").Value
+                        arquivo.Worksheets(0).Cells("U" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("U" & qtdVariable).Value = rs.Fields("dia20").Value
-                        arquivo.Worksheets(0).Cells("U" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("U" & ultimaLinha).Value = rs.Fields("dia20").Value
+                        arquivo.Worksheets(0).Cells("U" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s20").Value.ToString) = False Then
                             saldoDia20 = rs.Fields("s20").Value
@@ -758,11 +758,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("V" & qtdVariable).Value = rs.Fields("s21").Value
-                        arquivo.Worksheets(0).Cells("V" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("V" & ultimaLinha).Value = rs.Fields("s21").Value
+                        arquivo.Worksheets(0).Cells("V" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("V" & qtdVariable).Value = rs.Fields("dia21").Value
-                        arquivo.Worksheets(0).Cells("V" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("V" & ultimaLinha).Value = rs.Fields("dia21").Value
+                        arquivo.Worksheets(0).Cells("V" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s21").Value.ToString) = False Then
                             saldoDia21 = rs.Fields("s21").Value
@@ -770,11 +770,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("W" & qtdVariable).Value = rs.Fields("s22").Value
-                        arquivo.Worksheets(0).Cells("W" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("W" & ultimaLinha).Value = rs.Fields("s22").Value
+                        arquivo.Worksheets(0).Cells("W" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("W" & qtdVariable).Value = rs.Fields("dia22").Value
-                        arquivo.Worksheets(0).Cells("W" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("W" & ultimaLinha).Value = rs.Fields("dia22").Value
+                        arquivo.Worksheets(0).Cells("W" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s22").Value.ToString) = False Then
                             saldoDia22 = rs.Fields("s22").Value
@@ -782,11 +782,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("X" & qtdVariable).Value = rs.Fields("s23").Value
-                        arquivo.Worksheets(0).Cells("X" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("X" & ultimaLinha).Value = rs.Fields("s23").Value
+                        arquivo.Worksheets(0).Cells("X" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("X" & qtdVariable).Value = rs.Fields("dia23").Value
-                        arquivo.Worksheets(0).Cells("X" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("X" & ultimaLinha).Value = rs.Fields("dia23").Value
+                        arquivo.Worksheets(0).Cells("X" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s23").Value.ToString) = False Then
                             saldoDia23 = rs.Fields("s23").Value
@@ -794,11 +794,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("Y" & qtdVariable).Value = rs.Fields("s24").Value
-                        arquivo.Worksheets(0).Cells("Y" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("Y" & ultimaLinha).Value = rs.Fields("s24").Value
+                        arquivo.Worksheets(0).Cells("Y" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("Y" & qtdVariable).Value = rs.Fields("dia24").Value
-                        arquivo.Worksheets(0).Cells("Y" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("Y" & ultimaLinha).Value = rs.Fields("dia24").Value
+                        arquivo.Worksheets(0).Cells("Y" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s24").Value.ToString) = False Then
                             saldoDia24 = rs.Fields("s24").Value
@@ -806,11 +806,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("Z" & qtdVariable).Value = rs.Fields("s25").Value
-                        arquivo.Worksheets(0).Cells("Z" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("Z" & ultimaLinha).Value = rs.Fields("s25").Value
+                        arquivo.Worksheets(0).Cells("Z" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("Z" & qtdVariable).Value = rs.Fields("dia25").Value
-                        arquivo.Worksheets(0).Cells("Z" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("Z" & ultimaLinha).Value = rs.Fields("dia25").Value
+                        arquivo.Worksheets(0).Cells("Z" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s25").Value.ToString) = False Then
                             saldoDia25 = rs.Fields("s25").Value
@@ -818,11 +818,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("AA" & qtdVariable).Value = rs.Fields("s26").Value
-                        arquivo.Worksheets(0).Cells("AA" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AA" & ultimaLinha).Value = rs.Fields("s26").Value
+                        arquivo.Worksheets(0).Cells("AA" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("AA" & qtdVariable).Value = rs.Fields("dia26").Value
-                        arquivo.Worksheets(0).Cells("AA" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AA" & ultimaLinha).Value = rs.Fields("dia26").Value
+                        arquivo.Worksheets(0).Cells("AA" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s26").Value.ToString) = False Then
                             saldoDia26 = rs.Fields("s26").Value
@@ -830,11 +830,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("AB" & qtdVariable).Value = rs.Fields("s27").Value
-                        arquivo.Worksheets(0).Cells("AB" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AB" & ultimaLinha).Value = rs.Fields("s27").Value
+                        arquivo.Worksheets(0).Cells("AB" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("AB" & qtdVariable).Value = rs.Fields("dia27").Value
-                        arquivo.Worksheets(0).Cells("AB" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AB" & ultimaLinha).Value = rs.Fields("dia27").Value
+                        arquivo.Worksheets(0).Cells("AB" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s27").Value.ToString) = False Then
                             saldoDia27 = rs.Fields("s27").Value
@@ -842,11 +842,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("AC" & qtdVariable).Value = rs.Fields("s28").Value
-                        arquivo.Worksheets(0).Cells("AC" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AC" & ultimaLinha).Value = rs.Fields("s28").Value
+                        arquivo.Worksheets(0).Cells("AC" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("AC" & qtdVariable).Value = rs.Fields("dia28").Value
-                        arquivo.Worksheets(0).Cells("AC" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AC" & ultimaLinha).Value = rs.Fields("dia28").Value
+                        arquivo.Worksheets(0).Cells("AC" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s28").Value.ToString) = False Then
                             saldoDia28 = rs.Fields("s28").Value
@@ -854,11 +854,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("AD" & qtdVariable).Value = rs.Fields("s29").Value
-                        arquivo.Worksheets(0).Cells("AD" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AD" & ultimaLinha).Value = rs.Fields("s29").Value
+                        arquivo.Worksheets(0).Cells("AD" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("AD" & qtdVariable).Value = rs.Fields("dia29").Value
-                        arquivo.Worksheets(0).Cells("AD" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AD" & ultimaLinha).Value = rs.Fields("dia29").Value
+                        arquivo.Worksheets(0).Cells("AD" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s29").Value.ToString) = False Then
                             saldoDia29 = rs.Fields("s29").Value
@@ -866,11 +866,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("AE" & qtdVariable).Value = rs.Fields("s30").Value
-                        arquivo.Worksheets(0).Cells("AE" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AE" & ultimaLinha).Value = rs.Fields("s30").Value
+                        arquivo.Worksheets(0).Cells("AE" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("AE" & qtdVariable).Value = rs.Fields("dia30").Value
-                        arquivo.Worksheets(0).Cells("AE" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AE" & ultimaLinha).Value = rs.Fields("dia30").Value
+                        arquivo.Worksheets(0).Cells("AE" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s30").Value.ToString) = False Then
                             saldoDia30 = rs.Fields("s30").Value
@@ -878,11 +878,11 @@ Public Class frmListFluxoOrcadoDia
                     End If
 
                     If rs.Fields("Descricao").Value = "Saldo Inicial" Then
-                        arquivo.Worksheets(0).Cells("AF" & qtdVariable).Value = rs.Fields("s31").Value
-                        arquivo.Worksheets(0).Cells("AF" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AF" & ultimaLinha).Value = rs.Fields("s31").Value
+                        arquivo.Worksheets(0).Cells("AF" & ultimaLinha).Style.NumberFormat = "#,##0.00"
                     Else
-                        arquivo.Worksheets(0).Cells("AF" & qtdVariable).Value = rs.Fields("dia31").Value
-                        arquivo.Worksheets(0).Cells("AF" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                        arquivo.Worksheets(0).Cells("AF" & ultimaLinha).Value = rs.Fields("dia31").Value
+                        arquivo.Worksheets(0).Cells("AF" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                         If String.IsNullOrEmpty(rs.Fields("s31").Value.ToString) = False Then
                             saldoDia31 = rs.Fields("s31").Value
@@ -894,202 +894,202 @@ Public Class frmListFluxoOrcadoDia
 
                 ' The 'Saldo Final' line sits right below the last entry row. Its column for day
                 ' NN holds saldoDiaNN from the loop above.
-                qtdVariable += 1
-                arquivo.Worksheets(0).Cells("A" & qtdVariable).Value = "Saldo Final"
+                ultimaLinha += 1
+                arquivo.Worksheets(0).Cells("A" & ultimaLinha).Value = "Saldo Final"
 
                 ' A day's closing balance is written whenever it is not zero, so an overdrawn day
                 ' shows its negative balance. Zero and days without entries leave the cell blank,
                 ' but the number format is still applied.
                 If saldoDia01 <> 0 Then
-                    arquivo.Worksheets(0).Cells("B" & qtdVariable).Value = saldoDia01
+                    arquivo.Worksheets(0).Cells("B" & ultimaLinha).Value = saldoDia01
                 End If
 
-                arquivo.Worksheets(0).Cells("B" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("B" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia02 <> 0 Then
-                    arquivo.Worksheets(0).Cells("C" & qtdVariable).Value = saldoDia02
+                    arquivo.Worksheets(0).Cells("C" & ultimaLinha).Value = saldoDia02
                 End If
 
-                arquivo.Worksheets(0).Cells("C" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("C" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia03 <> 0 Then
-                    arquivo.Worksheets(0).Cells("D" & qtdVariable).Value = saldoDia03
+                    arquivo.Worksheets(0).Cells("D" & ultimaLinha).Value = saldoDia03
                 End If
 
-                arquivo.Worksheets(0).Cells("D" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("D" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia04 <> 0 Then
-                    arquivo.Worksheets(0).Cells("E" & qtdVariable).Value = saldoDia04
+                    arquivo.Worksheets(0).Cells("E" & ultimaLinha).Value = saldoDia04
                 End If
 
-                arquivo.Worksheets(0).Cells("E" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("E" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia05 <> 0 Then
-                    arquivo.Worksheets(0).Cells("F" & qtdVariable).Value = saldoDia05
+                    arquivo.Worksheets(0).Cells("F" & ultimaLinha).Value = saldoDia05
                 End If
 
-                arquivo.Worksheets(0).Cells("F" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("F" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia06 <> 0 Then
-                    arquivo.Worksheets(0).Cells("G" & qtdVariable).Value = saldoDia06
+                    arquivo.Worksheets(0).Cells("G" & ultimaLinha).Value = saldoDia06
                 End If
 
-                arquivo.Worksheets(0).Cells("G" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("G" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia07 <> 0 Then
-                    arquivo.Worksheets(0).Cells("H" & qtdVariable).Value = saldoDia07
+                    arquivo.Worksheets(0).Cells("H" & ultimaLinha).Value = saldoDia07
                 End If
 
-                arquivo.Worksheets(0).Cells("H" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("H" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia08 <> 0 Then
-                    arquivo.Worksheets(0).Cells("I" & qtdVariable).Value = saldoDia08
+                    arquivo.Worksheets(0).Cells("I" & ultimaLinha).Value = saldoDia08
                 End If
 
-                arquivo.Worksheets(0).Cells("I" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("I" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia09 <> 0 Then
-                    arquivo.Worksheets(0).Cells("J" & qtdVariable).Value = saldoDia09
+                    arquivo.Worksheets(0).Cells("J" & ultimaLinha).Value = saldoDia09
                 End If
 
-                arquivo.Worksheets(0).Cells("J" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("J" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia10 <> 0 Then
-                    arquivo.Worksheets(0).Cells("K" & qtdVariable).Value = saldoDia10
+                    arquivo.Worksheets(0).Cells("K" & ultimaLinha).Value = saldoDia10
                 End If
 
-                arquivo.Worksheets(0).Cells("K" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("K" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia11 <> 0 Then
-                    arquivo.Worksheets(0).Cells("L" & qtdVariable).Value = saldoDia11
+                    arquivo.Worksheets(0).Cells("L" & ultimaLinha).Value = saldoDia11
                 End If
 
-                arquivo.Worksheets(0).Cells("L" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("L" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia12 <> 0 Then
-                    arquivo.Worksheets(0).Cells("M" & qtdVariable).Value = saldoDia12
+                    arquivo.Worksheets(0).Cells("M" & ultimaLinha).Value = saldoDia12
                 End If
 
-                arquivo.Worksheets(0).Cells("M" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("M" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
 
                 If saldoDia13 <> 0 Then
-                    arquivo.Worksheets(0).Cells("N" & qtdVariable).Value = saldoDia13
+                    arquivo.Worksheets(0).Cells("N" & ultimaLinha).Value = saldoDia13
                 End If
 
-                arquivo.Worksheets(0).Cells("N" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("N" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia14 <> 0 Then
-                    arquivo.Worksheets(0).Cells("O" & qtdVariable).Value = saldoDia14
+                    arquivo.Worksheets(0).Cells("O" & ultimaLinha).Value = saldoDia14
                 End If
 
-                arquivo.Worksheets(0).Cells("O" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("O" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia15 <> 0 Then
-                    arquivo.Worksheets(0).Cells("P" & qtdVariable).Value = saldoDia15
+                    arquivo.Worksheets(0).Cells("P" & ultimaLinha).Value = saldoDia15
                 End If
 
-                arquivo.Worksheets(0).Cells("P" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("P" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia16 <> 0 Then
-                    arquivo.Worksheets(0).Cells("Q" & qtdVariable).Value = saldoDia16
+                    arquivo.Worksheets(0).Cells("Q" & ultimaLinha).Value = saldoDia16
                 End If
 
-                arquivo.Worksheets(0).Cells("Q" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("Q" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia17 <> 0 Then
-                    arquivo.Worksheets(0).Cells("R" & qtdVariable).Value = saldoDia17
+                    arquivo.Worksheets(0).Cells("R" & ultimaLinha).Value = saldoDia17
                 End If
 
-                arquivo.Worksheets(0).Cells("R" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("R" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia18 <> 0 Then
-                    arquivo.Worksheets(0).Cells("S" & qtdVariable).Value = saldoDia18
+                    arquivo.Worksheets(0).Cells("S" & ultimaLinha).Value = saldoDia18
                 End If
 
-                arquivo.Worksheets(0).Cells("S" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("S" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia19 <> 0 Then
-                    arquivo.Worksheets(0).Cells("T" & qtdVariable).Value = saldoDia19
+                    arquivo.Worksheets(0).Cells("T" & ultimaLinha).Value = saldoDia19
                 End If
 
-                arquivo.Worksheets(0).Cells("T" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("T" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia20 <> 0 Then
-                    arquivo.Worksheets(0).Cells("U" & qtdVariable).Value = saldoDia20
+                    arquivo.Worksheets(0).Cells("U" & ultimaLinha).Value = saldoDia20
                 End If
 
-                arquivo.Worksheets(0).Cells("U" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("U" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia21 <> 0 Then
-                    arquivo.Worksheets(0).Cells("V" & qtdVariable).Value = saldoDia21
+                    arquivo.Worksheets(0).Cells("V" & ultimaLinha).Value = saldoDia21
                 End If
 
-                arquivo.Worksheets(0).Cells("V" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("V" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia22 <> 0 Then
-                    arquivo.Worksheets(0).Cells("W" & qtdVariable).Value = saldoDia22
+                    arquivo.Worksheets(0).Cells("W" & ultimaLinha).Value = saldoDia22
                 End If
 
-                arquivo.Worksheets(0).Cells("W" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("W" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia23 <> 0 Then
-                    arquivo.Worksheets(0).Cells("X" & qtdVariable).Value = saldoDia23
+                    arquivo.Worksheets(0).Cells("X" & ultimaLinha).Value = saldoDia23
                 End If
 
-                arquivo.Worksheets(0).Cells("X" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("X" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia24 <> 0 Then
-                    arquivo.Worksheets(0).Cells("Y" & qtdVariable).Value = saldoDia24
+                    arquivo.Worksheets(0).Cells("Y" & ultimaLinha).Value = saldoDia24
                 End If
 
-                arquivo.Worksheets(0).Cells("Y" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("Y" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia25 <> 0 Then
-                    arquivo.Worksheets(0).Cells("Z" & qtdVariable).Value = saldoDia25
+                    arquivo.Worksheets(0).Cells("Z" & ultimaLinha).Value = saldoDia25
                 End If
 
-                arquivo.Worksheets(0).Cells("Z" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("Z" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia26 <> 0 Then
-                    arquivo.Worksheets(0).Cells("AA" & qtdVariable).Value = saldoDia26
+                    arquivo.Worksheets(0).Cells("AA" & ultimaLinha).Value = saldoDia26
                 End If
 
-                arquivo.Worksheets(0).Cells("AA" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("AA" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia27 <> 0 Then
-                    arquivo.Worksheets(0).Cells("AB" & qtdVariable).Value = saldoDia27
+                    arquivo.Worksheets(0).Cells("AB" & ultimaLinha).Value = saldoDia27
                 End If
 
-                arquivo.Worksheets(0).Cells("AB" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("AB" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia28 <> 0 Then
-                    arquivo.Worksheets(0).Cells("AC" & qtdVariable).Value = saldoDia28
+                    arquivo.Worksheets(0).Cells("AC" & ultimaLinha).Value = saldoDia28
                 End If
 
-                arquivo.Worksheets(0).Cells("AC" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("AC" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia29 <> 0 Then
-                    arquivo.Worksheets(0).Cells("AD" & qtdVariable).Value = saldoDia29
+                    arquivo.Worksheets(0).Cells("AD" & ultimaLinha).Value = saldoDia29
                 End If
 
-                arquivo.Worksheets(0).Cells("AD" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("AD" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia30 <> 0 Then
-                    arquivo.Worksheets(0).Cells("AE" & qtdVariable).Value = saldoDia30
+                    arquivo.Worksheets(0).Cells("AE" & ultimaLinha).Value = saldoDia30
                 End If
 
-                arquivo.Worksheets(0).Cells("AE" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("AE" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
                 If saldoDia31 <> 0 Then
-                    arquivo.Worksheets(0).Cells("AF" & qtdVariable).Value = saldoDia31
+                    arquivo.Worksheets(0).Cells("AF" & ultimaLinha).Value = saldoDia31
                 End If
 
-                arquivo.Worksheets(0).Cells("AF" & qtdVariable).Style.NumberFormat = "#,##0.00"
+                arquivo.Worksheets(0).Cells("AF" & ultimaLinha).Style.NumberFormat = "#,##0.00"
 
-                ' qtdVariable is left two rows past the 'Saldo Final' line. It is not read again
+                ' ultimaLinha is left two rows past the 'Saldo Final' line. It is not read again
                 ' before the save.
-                qtdVariable += 2
+                ultimaLinha += 2
 
                 Try
                     ' A save failure only shows a message. The exception text is not shown, and
