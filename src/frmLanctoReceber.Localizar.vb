@@ -252,7 +252,7 @@ Partial Public Class frmLanctoReceber
     End Sub
     Private Sub AdicionarCusto()
         Dim lvIten As New ListViewItem
-        Dim Msg, Cmsg As String
+        Dim Msg As String
 
         Dim camposTeste() As Control = {txtCodCusto, txtValorCusto}
         Msg = TestarCampos(camposTeste)
@@ -333,7 +333,7 @@ Partial Public Class frmLanctoReceber
     End Sub
     Private Sub AdicionarVenc()
         Dim lvIten As New ListViewItem
-        Dim Msg, Cmsg As String
+        Dim Msg As String
 
         Dim camposTeste() As Control = {txtNumeroDocumento, txtValorVenc}
         Msg = TestarCampos(camposTeste)
