@@ -27,7 +27,7 @@ Partial Public Class frmLanctoPagar
 
         If rsLancto.RecordCount = 0 Then
             MsgBox("Código não encontrado!", MsgBoxStyle.Exclamation)
-            classPrincipal.LimparForm(Me)
+            LimparCampos()
             txtCodigo.Focus()
             rsLancto.Close()
             Exit Sub

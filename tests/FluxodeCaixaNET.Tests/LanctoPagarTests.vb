@@ -55,10 +55,16 @@ Public Class LanctoPagarTests
     ''' one due date of the cost total (or of venc) and one cost centre of the gross value.
     ''' </summary>
     Private Shared Function Novo(doc As String, Optional pelaBarra As Boolean = False, Optional imposto As Integer = 0,
-                                 Optional venc As String = Nothing) As frmLanctoPagar
+                                 Optional venc As String = Nothing, Optional codigoDesconhecido As String = Nothing) As frmLanctoPagar
         Dim f = Abrir(pelaBarra)
         Using d As New Dialogos
-            Clicar(f.BttNovo)
+            If codigoDesconhecido Is Nothing Then
+                Clicar(f.BttNovo)
+            Else
+                f.txtCodigo.Focus() : f.txtCodigo.Text = codigoDesconhecido : f.txtNumeroDocumento.Focus()
+                Assert.Equal({"Código não encontrado!"}, d.Mensagens)
+                d.Mensagens.Clear()
+            End If
             f.cbTipoDocumento.SelectedIndex = 0
             f.txtNumeroDocumento.Text = doc
             f.LocalizarFavorecido(idFornecedor)
@@ -119,6 +125,14 @@ Public Class LanctoPagarTests
         Assert.Equal(Format(Today.AddDays(30), "yyyy-MM-dd") & " NF-1001 1000.00", Valor("select group_concat(concat_ws(' ', date(DataVencimento), Documento, ValorPagar)) from Vencimentos where IdLancamentos = @p0", id))
         Assert.Equal(idCentro & " 9.77.901 1000.00", Valor("select group_concat(concat_ws(' ', IdCentroCusto, Codigo, ValorCentroCusto)) from pagarcentrocusto where IdLancamento = @p0", id))
         Assert.Equal("C 2.01.901 1000.00; D 1.01.901 1000.00", Contabil(id))
+        FecharTudo()
+    End Sub
+
+    <Fact>
+    Public Sub Codigo_nao_encontrado_e_depois_um_lancamento_novo_salva()
+        Dim f = Novo("NF-2002", codigoDesconhecido:="99999")
+        Salvar(f)
+        Assert.Equal("NF-2002", Valor("select NumeroDocumento from pagar where IdLancamento = @p0", CInt(f.txtCodigoPrincipal.Text)))
         FecharTudo()
     End Sub
 
