@@ -57,6 +57,8 @@ Public Class frmPesquisaSimples
         Next
         If cbColuna.Items.Count > 0 Then cbColuna.SelectedIndex = 0
         AddHandler cbColuna.SelectedIndexChanged, AddressOf txtFiltro_TextChanged
+        ' It closes with the screen that opened it, as owned windows do on Windows (Mono only hides them).
+        If Owner IsNot Nothing Then AddHandler Owner.FormClosed, Sub() Close()
         Call Carregar()
     End Sub
 

@@ -26,6 +26,8 @@ Public Class frmRelatorio
         Next
         abas.TabPages.Add(pagina)
         Me.Controls.Add(abas)
+        ' It closes with the screen that shows it, as owned windows do on Windows (Mono only hides them).
+        If Owner IsNot Nothing Then AddHandler Owner.FormClosed, Sub() Close()
         MyBase.OnLoad(e)
     End Sub
 

@@ -60,6 +60,13 @@ Public Class LoginTests
     Public Sub Sair_fecha_a_janela_principal_e_as_telas_abertas()
         Dim p = Entrar()
         Clicar(p.ConfiguraçõesToolStripMenuItem)
+        ' The viewer and the search window of a screen that was closed leave with it.
+        Executar("insert ignore into centro_custo (id, id_string, descricao) values (8601, '8.61.001', 'CC SAIR')")
+        Clicar(p.CentroDeCustosToolStripMenuItem)
+        Dim cc = Aberto(Of frmCadastroCentroCusto)()
+        Clicar(cc.btImprimir)
+        Clicar(cc.btPesquisar)
+        Clicar(cc.btFechar)
         Clicar(p.CentroDeCustosToolStripMenuItem)
         Clicar(Aberto(Of frmCadastroCentroCusto).btPesquisar)
         Assert.NotNull(Aberto(Of Apoio.UI.frmPesquisaSimples))
